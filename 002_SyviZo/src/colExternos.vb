@@ -1,0 +1,59 @@
+Option Strict Off
+Option Explicit On
+''' <summary>
+''' This is a keyed collection of clsExterno. The member's Miclave is left unset.
+''' </summary>
+Friend Class colExternos
+	Implements System.Collections.IEnumerable
+	Private mCol As Collection
+	
+	Public Function Add(ByRef sKey As String) As clsExterno
+		Dim objNewMember As clsExterno
+        objNewMember = New clsExterno
+
+        ' An empty key adds the member without a key, so it can then be reached only by position
+        ' or enumeration. A repeated non-empty key throws.
+        If Len(sKey) = 0 Then
+            mCol.Add(objNewMember)
+        Else
+            mCol.Add(objNewMember, sKey)
+        End If
+
+        Add = objNewMember
+        objNewMember = Nothing
+	End Function
+	
+	Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As clsExterno
+		Get
+			' A missing key or an out-of-range position throws.
+			Item = mCol.Item(vntIndexKey)
+		End Get
+	End Property
+	
+    Public ReadOnly Property Count() As Integer
+        Get
+            Count = mCol.Count()
+        End Get
+    End Property
+	Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+		GetEnumerator = mCol.GetEnumerator
+	End Function
+	Public Sub Remove(ByRef vntIndexKey As Object)
+		mCol.Remove(vntIndexKey)
+    End Sub
+
+    Private Sub Class_Initialize_Renamed()
+        mCol = New Collection
+    End Sub
+    Public Sub New()
+        MyBase.New()
+        Class_Initialize_Renamed()
+    End Sub
+    Private Sub Class_Terminate_Renamed()
+        mCol = Nothing
+    End Sub
+    Protected Overrides Sub Finalize()
+        Class_Terminate_Renamed()
+        MyBase.Finalize()
+    End Sub
+End Class
