@@ -408,7 +408,6 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     }
     public void Dispose()
     {
-        Finalize();
         System.GC.SuppressFinalize(this);
     }
 }
