@@ -1107,7 +1107,7 @@ ErrorComunicacion:
         aux_fyh(0) = Chr(conv_num_a_BCD(Second(Now)))
         aux_fyh(1) = Chr(conv_num_a_BCD(Minute(Now)))
         aux_fyh(2) = Chr(conv_num_a_BCD(Hour(Now)))
-        aux_fyh(3) = Chr(conv_num_a_BCD(Day(Now)))
+        aux_fyh(3) = Chr(conv_num_a_BCD(Microsoft.VisualBasic.Day(Now)))
         aux_fyh(4) = Chr(conv_num_a_BCD(Month(Now)))
         ' Weekday uses its default first day, so Sunday is 1 and Saturday is 7.
         aux_fyh(5) = Chr(conv_num_a_BCD(Weekday(Now)))
@@ -1157,7 +1157,7 @@ Error_Enviar_fyh:
         aux_fyh(0) = Chr(conv_num_a_BCD(Second(Now)))
         aux_fyh(1) = Chr(conv_num_a_BCD(Minute(Now)))
         aux_fyh(2) = Chr(conv_num_a_BCD(Hour(Now)))
-        aux_fyh(3) = Chr(conv_num_a_BCD(Day(Now)))
+        aux_fyh(3) = Chr(conv_num_a_BCD(Microsoft.VisualBasic.Day(Now)))
         aux_fyh(4) = Chr(conv_num_a_BCD(Month(Now)))
         aux_fyh(5) = Chr(conv_num_a_BCD(Weekday(Now)))
         aux_fyh(6) = Chr(conv_num_a_BCD(Val(Strings.Right(Year(Now), 2))))

@@ -1,7 +1,10 @@
 Option Strict Off
 Option Explicit On
 
-Module Constantes_publicas
+Module Constantes
+
+    Public Const ACK As String = Chr(6)
+    Public Const NAK As Short = 21
 
     Public Const gProgTekna As Integer = 2
     ''' <summary>

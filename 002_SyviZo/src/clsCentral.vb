@@ -292,7 +292,7 @@ Friend Class clsCentral
         'Nueva central
         mvarInternos = New colInternos
         Nombre = clsCentralName  'modelo de central
-        For i = 0 To SyviZo.clsNUM_INTERNOS - 1 'internos(anexos)
+        For i = 0 To clsPBX.clsNUM_INTERNOS - 1 'internos(anexos)
             ' Str puts a leading space before non-negative numbers, so keys look like "intn 5".
             ' The literal keys below, such as "voic 0" and "tanu 0", follow that same format.
             nombre_int = "intn" & Str(i)
@@ -307,14 +307,14 @@ Friend Class clsCentral
             Internos(nombre_int).MiAgenda.crear_propiedades()
         Next
         'internos IP
-        If (SyviZo.clsIPints > 0) Then
+        If (clsPBX.clsIPints > 0) Then
             ' IP extension keys continue after the analog ones so the two never collide. For per 8
             ' they start 80 further on, so the first IP key is clsNUM_INTERNOS + 80.
             nn = clsNUM_INTERNOS
             If per = 8 Then
                 nn = nn + 80
             End If
-            For i = 0 To SyviZo.clsIPints - 1 'internos(anexos)
+            For i = 0 To clsPBX.clsIPints - 1 'internos(anexos)
                 nombre_int = "intn" & Str(i + nn)
                 Internos.Add(nombre_int)
                 Internos(nombre_int).Miclave = nombre_int
@@ -323,7 +323,7 @@ Friend Class clsCentral
             Next
         End If
 
-        For i = 0 To SyviZo.clsNUM_LU - 1
+        For i = 0 To clsPBX.clsNUM_LU - 1
             nombre_int = "lurn" & Str(i)
             Externos.Add(nombre_int)
             Externos(nombre_int).Miclave = nombre_int
@@ -367,7 +367,7 @@ Friend Class clsCentral
 
 
         'grupos de LU
-        For i = 0 To SyviZo.clsNUM_GR_LU - 1 'grupos de LU
+        For i = 0 To clsPBX.clsNUM_GR_LU - 1 'grupos de LU
             nombre_int = "grlu" & Str(i)
             Grupos_de_lu.Add(nombre_int)
             Grupos_de_lu(nombre_int).Miclave = nombre_int
@@ -379,7 +379,7 @@ Friend Class clsCentral
 
         'grupos de at
         If (isCIO Or getPbxID() = 7) Then
-            For i = 0 To SyviZo.clsNUM_GR_AT - 1 'grupos de at
+            For i = 0 To clsPBX.clsNUM_GR_AT - 1 'grupos de at
                 nombre_int = "grat" & Str(i)
                 Grupos_de_at.Add(nombre_int)
                 Grupos_de_at(nombre_int).Miclave = nombre_int
@@ -389,7 +389,7 @@ Friend Class clsCentral
         End If
         'grupos de fpi
         If (getPbxID() = 9 Or getPbxID() = 10 Or getPbxID() = 7 Or isCIO = True) Then
-            For i = 0 To SyviZo.clsNUM_GR_FPI - 1 'grupos de fpi
+            For i = 0 To clsPBX.clsNUM_GR_FPI - 1 'grupos de fpi
                 nombre_int = "gfpi" & Str(i)
                 Grupos_de_fpi.Add(nombre_int)
                 Grupos_de_fpi(nombre_int).Miclave = nombre_int
@@ -400,7 +400,7 @@ Friend Class clsCentral
 
         'grupos de puls
         If (getPbxID() = 9) Then
-            For i = 0 To SyviZo.clsNUM_GR_PULS - 1
+            For i = 0 To clsPBX.clsNUM_GR_PULS - 1
                 nombre_int = "puls" & Str(i)
                 Grupos_de_puls.Add(nombre_int)
                 Grupos_de_puls(nombre_int).Miclave = nombre_int
@@ -425,7 +425,7 @@ Friend Class clsCentral
 
         'grupos de puls
         If (getPbxID() = 10) Then
-            For i = 0 To SyviZo.clsNUM_GR_PULS - 1
+            For i = 0 To clsPBX.clsNUM_GR_PULS - 1
                 nombre_int = "puls" & Str(i)
                 Grupos_de_puls.Add(nombre_int)
                 Grupos_de_puls(nombre_int).Miclave = nombre_int
@@ -440,7 +440,7 @@ Friend Class clsCentral
         End If
 
         'internos virtuales
-        For i = 0 To SyviZo.clsNUM_VIRTUALES - 1
+        For i = 0 To clsPBX.clsNUM_VIRTUALES - 1
             ' de momento arrancamos desde el 900
             nombre_int = "ivir" & Str(i)
             InternosVirtuales.Add(nombre_int)
@@ -450,7 +450,7 @@ Friend Class clsCentral
             InternosVirtuales(nombre_int).crear_propidades()
         Next
 
-        For i = 0 To SyviZo.clsNUM_ANDROIDES - 1
+        For i = 0 To clsPBX.clsNUM_ANDROIDES - 1
             nombre_int = "iand" & Str(i)
             InternosAndroides.Add(nombre_int)
             InternosAndroides(nombre_int).Miclave = nombre_int
@@ -515,7 +515,7 @@ Friend Class clsCentral
         Tabla_de_rall.Miclave = nombre_int
         Tabla_de_rall.Nombre = "Tabla de RALL"
 
-        For i = 0 To SyviZo.clsNUM_PA - 1 'preatendedor
+        For i = 0 To clsPBX.clsNUM_PA - 1 'preatendedor
             nombre_int = "disa" & Str(i)
             DISAs.Add(nombre_int)
             DISAs(nombre_int).Miclave = nombre_int
@@ -581,7 +581,7 @@ Friend Class clsCentral
             End If
         Next
         If clsNUM_ANUN > 0 Then
-            For i = 0 To SyviZo.clsNUM_ANUN - 1 'anunciador
+            For i = 0 To clsPBX.clsNUM_ANUN - 1 'anunciador
                 nombre_int = "anun"
                 ' Anunciador is a single field and each pass creates a new object under the key
                 ' "anun", so after the loop it holds the object from the last pass.

@@ -7,4 +7,64 @@ Friend Class clsEntradaNumero
     Public Miclave_num As Short
 	Public Nombre As String
 	Private p(8, 4) As String
+
+    ''' <summary>
+    ''' Row i is input i, whose clsLREN words start at clsINICIO_ENT_NUMERO + clsLREN * (i - 1).
+    ''' Column 0 numbers the input. Words 0 to 2 are shown as numbers because their meaning is not
+    ''' known. Words 3 to 6 are taken as a 16-digit number, four digits per word as in the
+    ''' directories, since seven words leave four for it. The count of eight inputs is assumed.
+    ''' </summary>
+    Public Sub asigna_propiedades()
+        Dim i As Short
+        Dim j As Short
+
+        For i = 1 To UBound(p, 1)
+            p(i, 0) = "Entrada,F," & Str(i) & ",0"
+            For j = 1 To 3
+                p(i, j) = "Reg." & Str(j - 1) & ",DMP," & Str(clsINICIO_ENT_NUMERO + clsLREN * (i - 1) + j - 1) & ",0,0,15"
+            Next j
+            p(i, 4) = "Número,D," & Str(clsINICIO_ENT_NUMERO + clsLREN * (i - 1) + 3) & ",0,16"
+        Next i
+    End Sub
+
+    ''' <summary>
+    ''' Grid row fila and column columna show p(fila, columna). The grid never edits column 0.
+    ''' </summary>
+    Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short, ByRef columna As Short)
+        Select Case accion
+            Case Acciones_de_edicion.Iniciar_edicion
+                analiza_edicion_propiedad(valor, p(fila, columna), Miclave_num, False)
+            Case Acciones_de_edicion.Guardar_edicion
+                guarda_propiedad(valor, p(fila, columna), Miclave_num)
+        End Select
+    End Function
+
+    Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
+        Dim i As Short
+        Dim j As Short
+
+        ' The descriptors are rebuilt before every display, as clsT_RALL does.
+        asigna_propiedades()
+        With ListaProp
+            .Cols = UBound(p, 2) + 1
+            ' Row 0 of p is never filled, so grid row 0 shows the labels of row 1 as headers.
+            .Rows = UBound(p, 1) + 1
+            .Row = 0
+            For j = 0 To UBound(p, 2)
+                .Col = j
+                .set_ColWidth(j, VB6.PixelsToTwipsX(.Width) / .Cols)
+                .Text = lee_nombre_prop(p(1, j))
+                .CellFontBold = True
+            Next j
+            For i = 1 To UBound(p, 1)
+                .Row = i
+                For j = 0 To UBound(p, 2)
+                    .Col = j
+                    .CellAlignment = 1
+                    .Text = calcula_valor_prop(p(i, j), Miclave_num)
+                Next j
+            Next i
+        End With
+    End Function
+
 End Class

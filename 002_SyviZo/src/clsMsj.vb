@@ -61,4 +61,66 @@ Friend Class clsMsj
 		End If
 	End Function
 	
+	''' <summary>
+	''' Row i below n is menu key i and row n the word shared by the default menu, the counters and
+	''' the scroll, with n = 10 for messages 01/02 and 4 for the others, the rows at which
+	''' calcula_pos_disa moves to the default-menu area. What the words hold is not known, so each
+	''' is shown as two byte numbers. Returns n.
+	''' </summary>
+	Private Function asigna_propiedades() As Short
+		Dim i As Short
+		Dim n As Short
+		
+		If num_msj < 2 Then n = 10 Else n = 4
+		For i = 1 To n
+			If i < n Then
+				p(i, 0) = "Opción,INF,0,Tecla" & Str(i) & ",0"
+			Else
+				p(i, 0) = "Opción,INF,0,Por defecto,0"
+			End If
+			p(i, 1) = "Byte alto,DMP," & Str(calcula_pos_disa(i)) & ",0,8,15"
+			p(i, 2) = "Byte bajo,DMP," & Str(calcula_pos_disa(i)) & ",0,0,7"
+		Next i
+		asigna_propiedades = n
+	End Function
+	
+	''' <summary>
+	''' Grid row fila and column columna show p(fila, columna). The addresses are absolute, so no
+	''' owner number is needed.
+	''' </summary>
+	Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short, ByRef columna As Short)
+		Select Case accion
+			Case Acciones_de_edicion.Iniciar_edicion
+				analiza_edicion_propiedad(valor, p(fila, columna), 0, False)
+			Case Acciones_de_edicion.Guardar_edicion
+				guarda_propiedad(valor, p(fila, columna), 0)
+		End Select
+	End Function
+	
+	Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
+		Dim i As Short
+		Dim j As Short
+		
+		With ListaProp
+			.Cols = UBound(p, 2) + 1
+			' Row 0 of p is never filled, so grid row 0 shows the labels of row 1 as headers.
+			.Rows = asigna_propiedades() + 1
+			.Row = 0
+			For j = 0 To UBound(p, 2)
+				.Col = j
+				.set_ColWidth(j, VB6.PixelsToTwipsX(.Width) / .Cols)
+				.Text = lee_nombre_prop(p(1, j))
+				.CellFontBold = True
+			Next j
+			For i = 1 To .Rows - 1
+				.Row = i
+				For j = 0 To UBound(p, 2)
+					.Col = j
+					.CellAlignment = 1
+					.Text = calcula_valor_prop(p(i, j), 0)
+				Next j
+			Next i
+		End With
+	End Function
+	
 End Class

@@ -18,7 +18,16 @@ Friend Class clsReleFecha
     Private p(49, 7) As String
 
     Public Sub asigna_propiedades()
+        Dim i As Short
+        Dim j As Short
 
+        ' One descriptor per word: record i, word j at clsINICIO_RELE_FECHA + clsLRRF * i + j.
+        ' What the words mean is not known, so each is shown as its number.
+        For i = 0 To UBound(p, 1)
+            For j = 0 To UBound(p, 2)
+                p(i, j) = "Reg." & Str(j) & ",DMP," & Str(clsINICIO_RELE_FECHA + clsLRRF * i + j) & ",0,0,15"
+            Next j
+        Next i
     End Sub
 
     ''' <summary>
@@ -27,5 +36,51 @@ Friend Class clsReleFecha
     Public Sub crear_propidades()
         asigna_propiedades()
     End Sub
+
+    ''' <summary>
+    ''' Grid row fila shows record fila - 1 and column columna its word columna - 1. The grid never
+    ''' edits column 0.
+    ''' </summary>
+    Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short, ByRef columna As Short)
+        Select Case accion
+            Case Acciones_de_edicion.Iniciar_edicion
+                analiza_edicion_propiedad(valor, p(fila - 1, columna - 1), Miclave_num, False)
+            Case Acciones_de_edicion.Guardar_edicion
+                guarda_propiedad(valor, p(fila - 1, columna - 1), Miclave_num)
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Row 0 holds the headers and column 0 numbers the records from 1, so every word of p has an
+    ''' editable cell.
+    ''' </summary>
+    Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
+        Dim i As Short
+        Dim j As Short
+
+        ' The descriptors are rebuilt before every display, as clsT_RALL does.
+        asigna_propiedades()
+        With ListaProp
+            .Cols = UBound(p, 2) + 2
+            .Rows = UBound(p, 1) + 2
+            .Row = 0
+            For j = 0 To .Cols - 1
+                .Col = j
+                .set_ColWidth(j, VB6.PixelsToTwipsX(.Width) / .Cols)
+                If j = 0 Then .Text = "Programa" Else .Text = lee_nombre_prop(p(0, j - 1))
+                .CellFontBold = True
+            Next j
+            For i = 0 To UBound(p, 1)
+                .Row = i + 1
+                .Col = 0
+                .Text = CStr(i + 1)
+                For j = 0 To UBound(p, 2)
+                    .Col = j + 1
+                    .CellAlignment = 1
+                    .Text = calcula_valor_prop(p(i, j), Miclave_num)
+                Next j
+            Next i
+        End With
+    End Function
 
 End Class

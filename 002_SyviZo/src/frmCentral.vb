@@ -363,7 +363,7 @@ Public Class frmCentral
             s = ComboBox1.SelectedItem.ToString
             j_port = Int32.Parse(s.Substring(3))
         Else
-            If Not clsPBX.clsUSBmode() And ComboBox1.Items.Count > 0 Then
+            If Not clsPBX.clsUSBmode And ComboBox1.Items.Count > 0 Then
                 ComboBox1.SelectedItem = ComboBox1.Items.Item(0)
                 s = ComboBox1.SelectedItem.ToString
                 j_port = Int32.Parse(s.Substring(3))

@@ -327,9 +327,9 @@ Partial Friend Class frmMain
                 Exit Sub
             End If
 
-            ' Character positions in txt match byte offsets only under a single-byte system code
-            ' page. Asc then returns the original byte values.
-            txt = System.Text.ASCIIEncoding.Default.GetString(b)
+            ' Decoded with the ANSI code page that Chr and Asc use (on Mono Encoding.Default is
+            ' UTF-8), so each byte is one character and Asc returns the original byte value.
+            txt = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetString(b)
 
             Select Case clsPBX.pbxID
 

@@ -79,7 +79,7 @@ Partial Friend Class frmMain
                 Me.Enabled = False
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-                FileOpen(filenum, filepath, OpenMode.Output)
+                Dim archivo As New IO.StreamWriter(filepath, False, System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
 
                 pbxProgID = clsPBX.getProgrammerName
 
@@ -127,10 +127,10 @@ Partial Friend Class frmMain
                     j = clsPBX.clsIPints
                     Mid$(pbxProgID, pos, 1) = VB.Chr(j)
 
-                    Print(filenum, pbxProgID)
+                    archivo.Write(pbxProgID)
 
                 Else
-                    Print(filenum, pbxProgID)
+                    archivo.Write(pbxProgID)
                 End If
 
                 ' The bound is inclusive, so clsFileLength + 1 bytes are taken, starting at
@@ -175,23 +175,23 @@ Partial Friend Class frmMain
                         ' flag is cleared so the next save is a full one. Models outside these
                         ' branches never clear it.
                         tmp = VB.Mid(realDataString, 1, realDataString.Length - 192)
-                        Print(filenum, tmp)
+                        archivo.Write(tmp)
                     Else
-                        Print(filenum, realDataString)
+                        archivo.Write(realDataString)
                     End If
                 ElseIf clsPBX.pbxID = 9 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Then
                     If saveAsMap Then
                         saveAsMap = False
                         tmp = VB.Mid(realDataString, 1, realDataString.Length - 192)
-                        Print(filenum, tmp)
+                        archivo.Write(tmp)
                     Else
-                        Print(filenum, realDataString)
+                        archivo.Write(realDataString)
                     End If
                 Else
-                    Print(filenum, realDataString)
+                    archivo.Write(realDataString)
                 End If
 
-                FileClose(filenum)
+                archivo.Close()
 
                 Me.Enabled = True
                 Me.Cursor = System.Windows.Forms.Cursors.Default

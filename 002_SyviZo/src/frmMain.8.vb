@@ -4,7 +4,6 @@ Imports SyviZo.clsByte
 Imports SyviZo.clsLang
 Imports SyviZo.nxLib.logMsg
 Imports Microsoft.Win32
-Imports Interop.MSCommLib
 Imports AxMSCommLib
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form

@@ -388,6 +388,7 @@ Partial Friend Class frmMain
         ' get the warning.
         If clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Or clsPBX.pbxID = 9 Then
             frmInfo.TextBox1.Text = getGroupInfo(True)
+            frmInfo.ShowDialog()
         Else
             MessageBox.Show("Opción no disponible para esta central", "Programador Callavia", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If

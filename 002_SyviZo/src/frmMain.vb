@@ -133,7 +133,7 @@ Imports System.Runtime.InteropServices
     ''' <summary>
     ''' The array holds twelve messages, indexes 0 to 11.
     ''' </summary>
-    Dim msg_de_error(11) As String
+    Friend msg_de_error(11) As String
     ''' <summary>
     ''' Colors are kept as OLE color integers rather than Color values. RGB puts red in the low
     ''' byte: RGB(192, 192, 192) = 192 + 192*256 + 192*65536 = 12632256 (&amp;HC0C0C0).
