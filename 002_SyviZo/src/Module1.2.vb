@@ -28,7 +28,10 @@ Partial Module Module1
         c = Split(prop, ",")
         pos = posicion(c, num)
         Select Case c(1)
-            Case "L", "L_AT", "L_MP", "N"
+            Case "N"
+                ' Relés: las direcciones de clsReleConf son provisionales, no posiciones de mem
+                Return edicion_prop.Cadena_No_asignado
+            Case "L", "L_AT", "L_MP"
                 v = valor_lista(c, num)
                 If MostrarPropNum Then Return CStr(v)
                 opciones_lista(c, codigos, textos)
@@ -97,7 +100,7 @@ Partial Module Module1
             actual = calcula_valor_prop(prop, num)
             If actual = .Cadena_No_asignado Then actual = ""
             Select Case c(1)
-                Case "L", "L_AT", "L_MP", "N"
+                Case "L", "L_AT", "L_MP"
                     ' flag (filas de tablas de internos) deja escribir el número en la lista
                     opciones_lista(c, codigos, textos)
                     .Lista = textos
@@ -139,7 +142,7 @@ Partial Module Module1
             hi = campo(c, 5)
             valor = Trim(valor)
             Select Case c(1)
-                Case "L", "L_AT", "L_MP", "N"
+                Case "L", "L_AT", "L_MP"
                     If valor = "" Then Exit Sub
                     opciones_lista(c, codigos, textos)
                     i = Array.IndexOf(textos, valor)
@@ -315,25 +318,15 @@ Partial Module Module1
         Return s Like "####" AndAlso Val(Left(s, 2)) <= 23 AndAlso Val(Right(s, 2)) <= 59
     End Function
 
-    ' Listas: pares código,texto desde el campo 6 (L, L_AT, L_MP); en N, los nombres que siguen
-    ' al campo 7 vacío, con códigos 0, 1, ... Un campo final suelto se ignora.
+    ' Listas: pares código,texto desde el campo 6 (L, L_AT, L_MP). Un campo final suelto se ignora.
     Private Sub opciones_lista(ByVal c() As String, ByRef codigos() As Integer, ByRef textos() As String)
         Dim i, n As Integer
-        If c(1) = "N" Then
-            n = UBound(c) - 8
-            ReDim codigos(n), textos(n)
-            For i = 0 To n
-                codigos(i) = i
-                textos(i) = c(i + 8)
-            Next
-        Else
-            n = (UBound(c) - 5) \ 2 - 1
-            ReDim codigos(n), textos(n)
-            For i = 0 To n
-                codigos(i) = campo(c, 6 + 2 * i)
-                textos(i) = c(7 + 2 * i)
-            Next
-        End If
+        n = (UBound(c) - 5) \ 2 - 1
+        ReDim codigos(n), textos(n)
+        For i = 0 To n
+            codigos(i) = campo(c, 6 + 2 * i)
+            textos(i) = c(7 + 2 * i)
+        Next
     End Sub
 
     ' L_MP no está en mem: refleja el modo de preatención (2 normal = 255, 1 multiempresa = 0)
@@ -379,5 +372,31 @@ Partial Module Module1
         If campo(c, 5) < 15 Then Return lee_bits(campo(c, 2) + campo(c, 3) * k, 7, 9) <> 0
         Return lee_bits(clsPBX.clsPROG_DESVIOS + k, 0, 9) <> 127
     End Function
+
+    ' Tablas de varias columnas (relés, entradas, mensajes DISA): la fila 0 de la grilla lleva en
+    ' negrita los nombres de una fila de p y las filas 1..filas los valores de cada descriptor. Con
+    ' numerar, la grilla muestra p(fila - 1, columna - 1) y la columna 0 numera los registros desde 1.
+    Public Sub Mostrar_tabla(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid, ByVal p(,) As String, ByVal filas As Short, ByVal num As Short, Optional ByVal numerar As Boolean = False)
+        Dim i, j, d As Short
+        d = If(numerar, 1, 0)
+        With ListaProp
+            .Cols = UBound(p, 2) + 1 + d
+            .Rows = filas + 1
+            For i = 0 To filas
+                .Row = i
+                For j = 0 To .Cols - 1
+                    .Col = j
+                    If i = 0 Then
+                        .set_ColWidth(j, VB6.PixelsToTwipsX(.Width) / .Cols)
+                        .CellFontBold = True
+                        .Text = If(j < d, "Registro", lee_nombre_prop(p(1 - d, j - d)))
+                    Else
+                        .CellAlignment = 1
+                        .Text = If(j < d, CStr(i), calcula_valor_prop(p(i - d, j - d), num))
+                    End If
+                Next j
+            Next i
+        End With
+    End Sub
 
 End Module

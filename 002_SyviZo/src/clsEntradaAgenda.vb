@@ -37,31 +37,8 @@ Friend Class clsEntradaAgenda
     End Function
 
     Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
-        Dim i As Short
-        Dim j As Short
-
-        ' The descriptors are rebuilt before every display, as clsT_RALL does.
         asigna_propiedades()
-        With ListaProp
-            .Cols = UBound(p, 2) + 1
-            ' Row 0 of p is never filled, so grid row 0 shows the labels of row 1 as headers.
-            .Rows = UBound(p, 1) + 1
-            .Row = 0
-            For j = 0 To UBound(p, 2)
-                .Col = j
-                .set_ColWidth(j, VB6.PixelsToTwipsX(.Width) / .Cols)
-                .Text = lee_nombre_prop(p(1, j))
-                .CellFontBold = True
-            Next j
-            For i = 1 To UBound(p, 1)
-                .Row = i
-                For j = 0 To UBound(p, 2)
-                    .Col = j
-                    .CellAlignment = 1
-                    .Text = calcula_valor_prop(p(i, j), Miclave_num)
-                Next j
-            Next i
-        End With
+        Mostrar_tabla(ListaProp, p, UBound(p, 1), Miclave_num)
     End Function
 
 End Class

@@ -98,29 +98,7 @@ Friend Class clsMsj
 	End Function
 	
 	Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
-		Dim i As Short
-		Dim j As Short
-		
-		With ListaProp
-			.Cols = UBound(p, 2) + 1
-			' Row 0 of p is never filled, so grid row 0 shows the labels of row 1 as headers.
-			.Rows = asigna_propiedades() + 1
-			.Row = 0
-			For j = 0 To UBound(p, 2)
-				.Col = j
-				.set_ColWidth(j, VB6.PixelsToTwipsX(.Width) / .Cols)
-				.Text = lee_nombre_prop(p(1, j))
-				.CellFontBold = True
-			Next j
-			For i = 1 To .Rows - 1
-				.Row = i
-				For j = 0 To UBound(p, 2)
-					.Col = j
-					.CellAlignment = 1
-					.Text = calcula_valor_prop(p(i, j), 0)
-				Next j
-			Next i
-		End With
+		Mostrar_tabla(ListaProp, p, asigna_propiedades(), 0)
 	End Function
 	
 End Class

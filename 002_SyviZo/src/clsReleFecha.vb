@@ -51,36 +51,12 @@ Friend Class clsReleFecha
     End Function
 
     ''' <summary>
-    ''' Row 0 holds the headers and column 0 numbers the records from 1, so every word of p has an
-    ''' editable cell.
+    ''' Row 0 holds the headers and column 0 numbers the records from 1, so every word of p has a
+    ''' cell.
     ''' </summary>
     Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
-        Dim i As Short
-        Dim j As Short
-
-        ' The descriptors are rebuilt before every display, as clsT_RALL does.
         asigna_propiedades()
-        With ListaProp
-            .Cols = UBound(p, 2) + 2
-            .Rows = UBound(p, 1) + 2
-            .Row = 0
-            For j = 0 To .Cols - 1
-                .Col = j
-                .set_ColWidth(j, VB6.PixelsToTwipsX(.Width) / .Cols)
-                If j = 0 Then .Text = "Programa" Else .Text = lee_nombre_prop(p(0, j - 1))
-                .CellFontBold = True
-            Next j
-            For i = 0 To UBound(p, 1)
-                .Row = i + 1
-                .Col = 0
-                .Text = CStr(i + 1)
-                For j = 0 To UBound(p, 2)
-                    .Col = j + 1
-                    .CellAlignment = 1
-                    .Text = calcula_valor_prop(p(i, j), Miclave_num)
-                Next j
-            Next i
-        End With
+        Mostrar_tabla(ListaProp, p, UBound(p, 1) + 1, Miclave_num, True)
     End Function
 
 End Class
