@@ -746,6 +746,7 @@ Partial Friend Class frmMain
         relocateComponents()
 
         My.Forms.SplashScreen.Show()
+        My.Forms.SplashScreen.Refresh() ' pinta ya: el hilo queda ocupado hasta cerrarla
 
         If Me.WindowState <> System.Windows.Forms.FormWindowState.Maximized Then
             Me.WindowState = System.Windows.Forms.FormWindowState.Maximized

@@ -107,7 +107,7 @@ Partial Friend Class frmMain
       If tbToolBar.Visible Then
             tvTreeView.Top = VB6.TwipsToPixelsY(VB6.PixelsToTwipsY(tbToolBar.Height) + VB6.PixelsToTwipsY(picTitles.Height))
         Else
-            tvTreeView.Top = picTitles.Height
+            tvTreeView.Top = picTitles.Top + picTitles.Height ' la barra de herramientas va abajo (Dock Bottom)
         End If
 
         ListaPropiedades.Top = tvTreeView.Top
