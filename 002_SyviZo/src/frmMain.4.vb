@@ -134,10 +134,11 @@ Partial Friend Class frmMain
                 End If
 
                 ' The bound is inclusive, so clsFileLength + 1 bytes are taken, starting at
-                ' mem(0). DoEvents keeps the window painting while the form stays disabled.
+                ' mem(0). DoEvents keeps the window painting while the form stays disabled; every
+                ' 1024 bytes only, as each call can wait some milliseconds (Mono).
                 For i = 0 To clsPBX.clsFileLength
                     realDataString = realDataString & VB.Chr(mem(i))
-                    System.Windows.Forms.Application.DoEvents()
+                    If i Mod 1024 = 0 Then System.Windows.Forms.Application.DoEvents()
                 Next
 
                 If clsPBX.pbxID = 3 Or clsPBX.pbxID = 3 Or clsPBX.pbxID = 4 Then
