@@ -13,15 +13,7 @@ Friend Class ClsEntradaRele
     ''' Column 0 numbers the input. What the words mean is not known, so each is shown as its number.
     ''' </summary>
     Public Sub asigna_propiedades()
-        Dim i As Short
-        Dim j As Short
-
-        For i = 1 To UBound(p, 1)
-            p(i, 0) = "Entrada,F," & Str(i) & ",0"
-            For j = 1 To UBound(p, 2)
-                p(i, j) = "Reg." & Str(j - 1) & ",DMP," & Str(clsINICIO_ENT_RELE + clsLRER * (i - 1) + j - 1) & ",0,0,15"
-            Next j
-        Next i
+        arma_tabla_registros(p, clsINICIO_ENT_RELE, clsLRER)
     End Sub
 
     ''' <summary>

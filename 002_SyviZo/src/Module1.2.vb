@@ -399,4 +399,16 @@ Partial Module Module1
         End With
     End Sub
 
+    ' Registros de las entradas del módulo E/S: la fila i de p es la entrada i, la columna 0 la
+    ' numera y cada columna j muestra como número la palabra inicio + largo * (i - 1) + j - 1.
+    Public Sub arma_tabla_registros(ByVal p(,) As String, ByVal inicio As Integer, ByVal largo As Integer)
+        Dim i, j As Short
+        For i = 1 To UBound(p, 1)
+            p(i, 0) = "Entrada,F," & Str(i) & ",0"
+            For j = 1 To UBound(p, 2)
+                p(i, j) = "Reg." & Str(j - 1) & ",DMP," & Str(inicio + largo * (i - 1) + j - 1) & ",0,0,15"
+            Next j
+        Next i
+    End Sub
+
 End Module

@@ -16,13 +16,9 @@ Friend Class clsEntradaNumero
     ''' </summary>
     Public Sub asigna_propiedades()
         Dim i As Short
-        Dim j As Short
 
+        arma_tabla_registros(p, clsINICIO_ENT_NUMERO, clsLREN)
         For i = 1 To UBound(p, 1)
-            p(i, 0) = "Entrada,F," & Str(i) & ",0"
-            For j = 1 To 3
-                p(i, j) = "Reg." & Str(j - 1) & ",DMP," & Str(clsINICIO_ENT_NUMERO + clsLREN * (i - 1) + j - 1) & ",0,0,15"
-            Next j
             p(i, 4) = "Número,D," & Str(clsINICIO_ENT_NUMERO + clsLREN * (i - 1) + 3) & ",0,16"
         Next i
     End Sub

@@ -1,0 +1,76 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Linq
+Imports System.Reflection
+
+' Recorrer el árbol (trabajo 3): cada clase de nodo, tocada con el mouse, llena la grilla con sus
+' propiedades, o muestra el panel "sin datos" si es una categoría; las extensiones con sus tres
+' pestañas. Mostrar_propiedades calla sus errores y deja la grilla oculta: eso es lo que se mira.
+<Collection("mem")>
+Public Class NavegacionTests
+
+    Private Shared Sub Evento(ByVal control As Control, ByVal metodo As String, ByVal args As EventArgs)
+        control.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
+    End Sub
+
+    Private Shared Function Nodos(ByVal lista As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return lista.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(Nodos(n.Nodes)))
+    End Function
+
+    ' Lo que muestra la grilla: las celdas de la primera fila de datos, o "sin datos"
+    Private Shared Function Mostrado(ByVal f As frmMain) As String
+        If f.fraNoDatos.Visible Then Return "sin datos"
+        If Not f.ListaPropiedades.Visible Then Return ""
+        Dim textos As New List(Of String)
+        With f.ListaPropiedades
+            .Row = 1
+            For j = 0 To .Cols - 1
+                .Col = j
+                textos.Add(.Text)
+            Next
+        End With
+        Return String.Join("|", textos).Trim("|"c)
+    End Function
+
+    <Theory>
+    <InlineData(1)>
+    <InlineData(4)>
+    <InlineData(5)>
+    <InlineData(7)>
+    Public Sub Cada_clase_de_nodo_llena_la_grilla_o_muestra_su_categoria(ByVal modelo As Integer)
+        Dim vacios As New List(Of String)
+        Dim clases As New HashSet(Of String)
+        Dim pestanas As New List(Of String)
+        Dim vistos = EnUI(Sub()
+                              Dim f = Global.SyviZo.My.MyProject.Forms.frmMain
+                              If Not f.Visible Then f.Show()
+                              frmMain.saveAndChangePBX(modelo)
+                              ' los dos primeros nodos de cada clase (las 4 letras de la clave)
+                              For Each grupo In Nodos(f.tvTreeView.Nodes).GroupBy(Function(n) Left(n.Name, 4))
+                                  clases.Add(grupo.Key)
+                                  For Each n In grupo.Take(2)
+                                      Evento(f.tvTreeView, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+                                      If Mostrado(f) = "" Then vacios.Add(n.Name & " " & n.Text)
+                                  Next
+                              Next
+                              ' las pestañas de un interno: general, entrantes, salientes
+                              Dim interno = Nodos(f.tvTreeView.Nodes).First(Function(n) Left(n.Name, 4) = "intn")
+                              Evento(f.tvTreeView, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(interno, MouseButtons.Left, 1, 0, 0))
+                              pestanas.Add(Mostrado(f))
+                              For x = 0 To f.tabPropiedades.Width Step 4
+                                  Dim antes = f.tabPropiedades.SelectedItem.Index
+                                  Evento(f.tabPropiedades, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, 5, 0))
+                                  If f.tabPropiedades.SelectedItem.Index <> antes Then pestanas.Add(Mostrado(f))
+                              Next
+                              Evento(f.tabPropiedades, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 5, 0))
+                          End Sub)
+        Assert.Empty(vistos)
+        Assert.Empty(vacios)
+        Assert.Contains("intn", clases)
+        Assert.Contains("cent", clases)
+        Assert.Equal(3, pestanas.Count)
+        Assert.Equal(3, pestanas.Distinct().Count())
+    End Sub
+
+End Class
