@@ -7,6 +7,7 @@ Imports System.Reflection
 ' Recorrer el árbol (trabajo 3): cada clase de nodo, tocada con el mouse, llena la grilla con sus
 ' propiedades, o muestra el panel "sin datos" si es una categoría; las extensiones con sus tres
 ' pestañas. Mostrar_propiedades calla sus errores y deja la grilla oculta: eso es lo que se mira.
+' Editar en la grilla (trabajo 4) y ver los valores numéricos (trabajo 5).
 <Collection("mem")>
 Public Class NavegacionTests
 
@@ -71,6 +72,68 @@ Public Class NavegacionTests
         Assert.Contains("cent", clases)
         Assert.Equal(3, pestanas.Count)
         Assert.Equal(3, pestanas.Distinct().Count())
+    End Sub
+
+    Private Shared Sub Tocar(ByVal f As frmMain, ByVal n As TreeNode)
+        Evento(f.tvTreeView, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+    End Sub
+
+    ' Doble clic en la columna de valores de la fila con esa etiqueta; devuelve la fila
+    Private Shared Function Editar(ByVal f As frmMain, ByVal etiqueta As String) As Short
+        With f.ListaPropiedades
+            .Col = 0
+            For fila As Short = 1 To .Rows - 1
+                .Row = fila
+                If .Text = etiqueta Then
+                    .Col = 1
+                    Evento(f.ListaPropiedades, "OnDoubleClick", EventArgs.Empty)
+                    Return fila
+                End If
+            Next
+        End With
+        Throw New ArgumentException(etiqueta)
+    End Function
+
+    Private Shared Function Valor(ByVal f As frmMain, ByVal fila As Short) As String
+        f.ListaPropiedades.Row = fila
+        f.ListaPropiedades.Col = 1
+        Return f.ListaPropiedades.Text
+    End Function
+
+    <Fact>
+    Public Sub Edicion_en_la_grilla_guarda_y_marca_el_cambio_y_rechaza_lo_no_valido_o_no_editable()
+        Dim servicio, numero As String
+        Dim hora As Integer
+        Dim vistos = EnUI(Sub()
+                              Dim f = Global.SyviZo.My.MyProject.Forms.frmMain
+                              If Not f.Visible Then f.Show()
+                              frmMain.saveAndChangePBX(1)
+                              Tocar(f, f.tvTreeView.Nodes("cent"))
+                              Estado.Modificada = False
+                              Dim fila = Editar(f, "Servicio")                ' lista fija
+                              Assert.True(f.Combo1.Visible)
+                              f.Combo1.Text = "Diurno"
+                              f.ListaPropiedades.Focus()                      ' deja el editor
+                              servicio = Valor(f, fila)
+                              f.mnuVerNum.PerformClick()                      ' Ver > Mostrar valores numéricos
+                              numero = Valor(f, fila)
+                              f.mnuVerNum.PerformClick()
+                              Assert.Equal("Diurno", Valor(f, fila))
+                              Editar(f, "Hora de conmutación a nocturno")     ' hh:mm
+                              Assert.True(f.Combo2.Visible)
+                              f.Combo2.Text = "25:00"
+                              f.ListaPropiedades.Focus()
+                              hora = mem(2 * clsPBX.clsHORA_NOCTURNO) + 256 * mem(2 * clsPBX.clsHORA_NOCTURNO + 1)
+                              Editar(f, "Versión de software (central inteligente)")
+                          End Sub)
+        Assert.Equal("Diurno", servicio)
+        Assert.Equal(0, mem(2 * clsPBX.clsDN))
+        Assert.True(Estado.Modificada)
+        Assert.Equal("0", numero)
+        Assert.Equal(&HFFFF, hora)
+        Assert.Equal(2, vistos.Count)
+        Assert.Contains("El horario ingresado no es válido", vistos(0))
+        Assert.Contains("no es editable", vistos(1))
     End Sub
 
 End Class
