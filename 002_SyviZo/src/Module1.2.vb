@@ -250,9 +250,9 @@ Partial Module Module1
         Return mem(2 * pos) + 256 * CInt(mem(2 * pos + 1))
     End Function
 
-    Private Sub escribe_palabra(ByVal pos As Integer, ByVal valor As Integer)
-        mem(2 * pos) = valor And &HFF
-        mem(2 * pos + 1) = (valor >> 8) And &HFF
+    Private Sub escribe_palabra(ByVal m() As Byte, ByVal pos As Integer, ByVal valor As Integer)
+        m(2 * pos) = valor And &HFF
+        m(2 * pos + 1) = (valor >> 8) And &HFF
     End Sub
 
     ' Máscara de los bits lo..hi (inclusivos, desde el bit 0). El hi 16 de L_AT no molesta: la
@@ -268,7 +268,7 @@ Partial Module Module1
     ' Lectura-modificación-escritura: los demás bits de la palabra no cambian
     Private Sub escribe_bits(ByVal pos As Integer, ByVal lo As Integer, ByVal hi As Integer, ByVal valor As Integer)
         Dim m As Integer = mascara(lo, hi) << lo
-        escribe_palabra(pos, (lee_palabra(pos) And Not m) Or ((valor << lo) And m))
+        escribe_palabra(mem, pos, (lee_palabra(pos) And Not m) Or ((valor << lo) And m))
     End Sub
 
     ' Nibbles de los pares lo,hi desde el campo 4 (FL, H), en hexadecimal: "123", "FFF"
@@ -374,11 +374,13 @@ Partial Module Module1
     End Function
 
     ' Tablas de varias columnas (relés, entradas, mensajes DISA): la fila 0 de la grilla lleva en
-    ' negrita los nombres de una fila de p y las filas 1..filas los valores de cada descriptor. Con
-    ' numerar, la grilla muestra p(fila - 1, columna - 1) y la columna 0 numera los registros desde 1.
-    Public Sub Mostrar_tabla(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid, ByVal p(,) As String, ByVal filas As Short, ByVal num As Short, Optional ByVal numerar As Boolean = False)
+    ' negrita los nombres de una fila de p y las filas 1..filas (si falta, una por fila de p) los
+    ' valores de cada descriptor. Con numerar, la grilla muestra p(fila - 1, columna - 1) y la
+    ' columna 0 numera los registros desde 1.
+    Public Sub Mostrar_tabla(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid, ByVal p(,) As String, ByVal num As Short, Optional ByVal numerar As Boolean = False, Optional ByVal filas As Short = -1)
         Dim i, j, d As Short
         d = If(numerar, 1, 0)
+        If filas < 0 Then filas = UBound(p, 1) + d
         With ListaProp
             .Cols = UBound(p, 2) + 1 + d
             .Rows = filas + 1
@@ -399,14 +401,26 @@ Partial Module Module1
         End With
     End Sub
 
+    ' Edición de una celda de tabla: prop es su descriptor y num su dueño
+    Public Sub edita_descriptor(ByVal accion As Acciones_de_edicion, ByVal valor As String, ByVal prop As String, ByVal num As Short)
+        Select Case accion
+            Case Acciones_de_edicion.Iniciar_edicion
+                analiza_edicion_propiedad(valor, prop, num, False)
+            Case Acciones_de_edicion.Guardar_edicion
+                guarda_propiedad(valor, prop, num)
+        End Select
+    End Sub
+
     ' Registros de las entradas del módulo E/S: la fila i de p es la entrada i, la columna 0 la
     ' numera y cada columna j muestra como número la palabra inicio + largo * (i - 1) + j - 1.
-    Public Sub arma_tabla_registros(ByVal p(,) As String, ByVal inicio As Integer, ByVal largo As Integer)
-        Dim i, j As Short
-        For i = 1 To UBound(p, 1)
-            p(i, 0) = "Entrada,F," & Str(i) & ",0"
-            For j = 1 To UBound(p, 2)
-                p(i, j) = "Reg." & Str(j - 1) & ",DMP," & Str(inicio + largo * (i - 1) + j - 1) & ",0,0,15"
+    ' Sin entrada (relés), p(i, j) es la palabra inicio + largo * i + j, desde p(0, 0).
+    Public Sub arma_tabla_registros(ByVal p(,) As String, ByVal inicio As Integer, ByVal largo As Integer, Optional ByVal entrada As Boolean = True)
+        Dim i, j, d As Short
+        d = If(entrada, 1, 0)
+        For i = d To UBound(p, 1)
+            If entrada Then p(i, 0) = "Entrada,F," & Str(i) & ",0"
+            For j = d To UBound(p, 2)
+                p(i, j) = "Reg." & Str(j - d) & ",DMP," & Str(inicio + largo * (i - d) + j - d) & ",0,0,15"
             Next j
         Next i
     End Sub

@@ -35,12 +35,12 @@ Partial Module Module1
                 campos = linea.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                 If linea.StartsWith("P ") Then
                     For i = 0 To If(campos.Length > 3, CInt(campos(3)), 1) - 1
-                        pon_palabra(img, CInt("&H" & campos(1)) + i, CInt("&H" & campos(2)))
+                        escribe_palabra(img, CInt("&H" & campos(1)) + i, CInt("&H" & campos(2)))
                     Next
                 ElseIf linea.StartsWith("F ") Then
                     ' El número decimal leído como hexadecimal da sus tres nibbles: 123 -> &H123
                     For i = 0 To CInt(campos(2)) - 1
-                        pon_palabra(img, CInt("&H" & campos(1)) + i, &HF000 Or CInt("&H" & (CInt(campos(3)) + i)))
+                        escribe_palabra(img, CInt("&H" & campos(1)) + i, &HF000 Or CInt("&H" & (CInt(campos(3)) + i)))
                     Next
                 End If
             Loop
@@ -48,18 +48,13 @@ Partial Module Module1
         Return img
     End Function
 
-    Private Sub pon_palabra(ByVal img() As Byte, ByVal palabra As Integer, ByVal valor As Integer)
-        img(2 * palabra) = valor And &HFF
-        img(2 * palabra + 1) = (valor >> 8) And &HFF
-    End Sub
-
     ' Copia a mem las palabras desde..desde+cantidad-1 de la imagen de fábrica
     Private Sub copia_palabras(ByVal img() As Byte, ByVal desde As Integer, ByVal cantidad As Integer)
         Array.Copy(img, 2 * desde, mem, 2 * desde, 2 * cantidad)
     End Sub
 
     ' Marca el programa como modificado (o recién cargado de fábrica) y lo muestra en la barra de estado
-    Private Sub actualiza_origen(ByVal de_fabrica As Boolean)
+    Public Sub actualiza_origen(ByVal de_fabrica As Boolean)
         Estado.Central = False
         Estado.Modificada = Not de_fabrica
         If de_fabrica Then

@@ -23,21 +23,13 @@ Friend Class clsEntradaNumero
         Next i
     End Sub
 
-    ''' <summary>
-    ''' Grid row fila and column columna show p(fila, columna). The grid never edits column 0.
-    ''' </summary>
     Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short, ByRef columna As Short)
-        Select Case accion
-            Case Acciones_de_edicion.Iniciar_edicion
-                analiza_edicion_propiedad(valor, p(fila, columna), Miclave_num, False)
-            Case Acciones_de_edicion.Guardar_edicion
-                guarda_propiedad(valor, p(fila, columna), Miclave_num)
-        End Select
+        edita_descriptor(accion, valor, p(fila, columna), Miclave_num)
     End Function
 
     Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
         asigna_propiedades()
-        Mostrar_tabla(ListaProp, p, UBound(p, 1), Miclave_num)
+        Mostrar_tabla(ListaProp, p, Miclave_num)
     End Function
 
 End Class

@@ -85,20 +85,14 @@ Friend Class clsMsj
 	End Function
 	
 	''' <summary>
-	''' Grid row fila and column columna show p(fila, columna). The addresses are absolute, so no
-	''' owner number is needed.
+	''' The addresses are absolute, so no owner number is needed.
 	''' </summary>
 	Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short, ByRef columna As Short)
-		Select Case accion
-			Case Acciones_de_edicion.Iniciar_edicion
-				analiza_edicion_propiedad(valor, p(fila, columna), 0, False)
-			Case Acciones_de_edicion.Guardar_edicion
-				guarda_propiedad(valor, p(fila, columna), 0)
-		End Select
+		edita_descriptor(accion, valor, p(fila, columna), 0)
 	End Function
 	
 	Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
-		Mostrar_tabla(ListaProp, p, asigna_propiedades(), 0)
+		Mostrar_tabla(ListaProp, p, 0, filas:=asigna_propiedades())
 	End Function
 	
 End Class

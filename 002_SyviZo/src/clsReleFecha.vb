@@ -18,16 +18,8 @@ Friend Class clsReleFecha
     Private p(49, 7) As String
 
     Public Sub asigna_propiedades()
-        Dim i As Short
-        Dim j As Short
 
-        ' One descriptor per word: record i, word j at clsINICIO_RELE_FECHA + clsLRRF * i + j.
-        ' What the words mean is not known, so each is shown as its number.
-        For i = 0 To UBound(p, 1)
-            For j = 0 To UBound(p, 2)
-                p(i, j) = "Reg." & Str(j) & ",DMP," & Str(clsINICIO_RELE_FECHA + clsLRRF * i + j) & ",0,0,15"
-            Next j
-        Next i
+        arma_tabla_registros(p, clsINICIO_RELE_FECHA, clsLRRF, False)
     End Sub
 
     ''' <summary>
@@ -37,17 +29,8 @@ Friend Class clsReleFecha
         asigna_propiedades()
     End Sub
 
-    ''' <summary>
-    ''' Grid row fila shows record fila - 1 and column columna its word columna - 1. The grid never
-    ''' edits column 0.
-    ''' </summary>
     Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short, ByRef columna As Short)
-        Select Case accion
-            Case Acciones_de_edicion.Iniciar_edicion
-                analiza_edicion_propiedad(valor, p(fila - 1, columna - 1), Miclave_num, False)
-            Case Acciones_de_edicion.Guardar_edicion
-                guarda_propiedad(valor, p(fila - 1, columna - 1), Miclave_num)
-        End Select
+        edita_descriptor(accion, valor, p(fila - 1, columna - 1), Miclave_num)
     End Function
 
     ''' <summary>
@@ -56,7 +39,7 @@ Friend Class clsReleFecha
     ''' </summary>
     Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
         asigna_propiedades()
-        Mostrar_tabla(ListaProp, p, UBound(p, 1) + 1, Miclave_num, True)
+        Mostrar_tabla(ListaProp, p, Miclave_num, True)
     End Function
 
 End Class

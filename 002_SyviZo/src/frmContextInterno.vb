@@ -10,7 +10,6 @@ Public Class frmContextInterno
         Dim interno As clsInterno
 
         If Not Me.Visible Then Exit Sub
-        edicion_prop.Cadena_No_asignado = "No asignado"
         interno = Central.Internos(fMainForm.getSelectedNode())
         origen = interno.Miclave_num - 1
         Label1.Text = "Copiar la configuración del interno " & Trim(interno.Nombre.Substring(6)) & _
@@ -42,13 +41,10 @@ Public Class frmContextInterno
         For Each renglon As Integer In CheckedListBox1.CheckedIndices
             hasta = registros_interno(indices(renglon))
             For j As Integer = 0 To UBound(desde)
-                mem(2 * hasta(j)) = mem(2 * desde(j))
-                mem(2 * hasta(j) + 1) = mem(2 * desde(j) + 1)
+                Array.Copy(mem, 2 * desde(j), mem, 2 * hasta(j), 2)
             Next
         Next
-        Estado.Central = False
-        Estado.Modificada = True
-        fMainForm.updateStatusBar()
+        actualiza_origen(False)
         MessageBox.Show("La configuración ha sido copiada a " & CheckedListBox1.CheckedIndices.Count & " internos.", "Programador Callavia", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub

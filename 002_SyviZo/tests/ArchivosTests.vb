@@ -12,7 +12,6 @@ Public Class ArchivosTests
     Implements IDisposable
 
     Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "syvizo_" & Guid.NewGuid().ToString("N"))
-    Private Shared ReadOnly formularios As New List(Of Form)     ' los que manejó Con, para liberarlos
 
     Public Sub New()
         Directory.CreateDirectory(carpeta)
@@ -27,20 +26,9 @@ Public Class ArchivosTests
         Return EnUI(Sub()
                         ModoPreatencion = False
                         CambiarCentral(1)
-                        Try
-                            prueba()
-                        Finally
-                            formularios.ForEach(Sub(f) f.Dispose())      ' no en la finalización
-                            formularios.Clear()
-                        End Try
+                        prueba()
                     End Sub, respuestas)
     End Function
-
-    Private Shared Sub CambiarCentral(ByVal id As Integer)
-        clsPBX.setPbxID(id)
-        activateMainFrame()
-        frmMain.changePBX()      ' árbol, Central y programa de fábrica del modelo
-    End Sub
 
     ' Respuesta para el diálogo de archivo de Mono: escribe la ruta y acepta (Nothing: cancela)
     Private Shared Function Archivo(ByVal ruta As String) As Action(Of Form)
@@ -50,19 +38,6 @@ Public Class ArchivosTests
                    CType(f.AcceptButton, Button).PerformClick()
                End Sub
     End Function
-
-    Private Shared Function Con(Of T As Form)(ByVal accion As Action(Of T)) As Action(Of Form)
-        Return Sub(f)
-                   formularios.Add(f)
-                   accion(f)
-               End Sub
-    End Function
-
-    Private Shared ReadOnly Palabra As Func(Of Integer, Integer) = Function(p) mem(2 * p) + 256 * mem(2 * p + 1)
-    Private Shared ReadOnly Poner As Action(Of Integer, Integer) = Sub(p, v)
-                                                                       mem(2 * p) = v And &HFF
-                                                                       mem(2 * p + 1) = v >> 8
-                                                                   End Sub
 
     <Fact>
     Public Sub Guardar_y_abrir_devuelve_la_misma_memoria_y_cancelar_no_guarda()

@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports System.IO
 Imports System.Linq
-Imports System.Reflection
 Imports System.Threading
 
 ' Arranque, central y puerto, barras y divisor, Acerca de, Cerrar y los programas del sistema que
@@ -12,20 +11,12 @@ Imports System.Threading
 ' arranque: desde la carpeta del programa y con los stand-ins de stubs/bin en el PATH.
 <Collection("mem")>
 Public Class ArranqueTests
-    Private Shared ReadOnly carpeta As String = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)
     Private Shared ReadOnly ini As String = Path.Combine(carpeta, "ProgCallavia.INI")
 
     Shared Sub New()
         Dim stubs = Path.GetFullPath(Path.Combine(carpeta, "../../../../../stubs/bin"))
         Environment.SetEnvironmentVariable("PATH", stubs & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
-
-    ' frmMain abierto (lo carga la primera prueba que lo pide)
-    Private Shared Function Principal() As frmMain
-        Dim f = Global.SyviZo.My.MyProject.Forms.frmMain
-        If Not f.Visible Then f.Show()
-        Return f
-    End Function
 
     ' Elige el ítem de frmMain y devuelve lo que anotó el stand-in que se abrió (sin la fecha);
     ' ningún cuadro de error debe aparecer
@@ -45,15 +36,10 @@ Public Class ArranqueTests
 
     ' frmCentral: elige la central de la lista y acepta
     Private Shared Function Elegir(ByVal central As String) As Action(Of Form)
-        Return Sub(g)
-                   Dim c As frmCentral = g
-                   c.ListBox1.SelectedItem = central
-                   c.OK_Button.PerformClick()
-               End Sub
-    End Function
-
-    Private Shared Function Palabra(ByVal p As Integer) As Integer
-        Return mem(2 * p) + 256 * mem(2 * p + 1)
+        Return Con(Of frmCentral)(Sub(c)
+                                      c.ListBox1.SelectedItem = central
+                                      c.OK_Button.PerformClick()
+                                  End Sub)
     End Function
 
     <Fact>
@@ -105,10 +91,10 @@ Public Class ArranqueTests
                               Dim f = Principal()
                               clsPBX.setPbxID(9)
                               f.SeleccionarLaCentralInteligenteToolStripMenuItem.PerformClick()
-                          End Sub, DialogResult.OK, New Action(Of Form)(Sub(g)
-                                                                           elegida = CType(g, frmCentral).ListBox1.SelectedItem
-                                                                           g.Close()
-                                                                       End Sub))
+                          End Sub, DialogResult.OK, Con(Of frmCentral)(Sub(g)
+                                                                          elegida = g.ListBox1.SelectedItem
+                                                                          g.Close()
+                                                                      End Sub))
         Finally
             clsBehavior.s_enable.s_208 = True
         End Try
@@ -135,7 +121,7 @@ Public Class ArranqueTests
 
                               Dim x = f.imgSplitter.Left
                               For Each ev In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
-                                  GetType(Control).GetMethod(ev, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.imgSplitter, {New MouseEventArgs(MouseButtons.Left, 1, 150, 10, 0)})
+                                  Evento(f.imgSplitter, ev, New MouseEventArgs(MouseButtons.Left, 1, 150, 10, 0))
                               Next
                               Assert.Equal(x + 150, f.tvTreeView.Width)
                               Assert.Equal(x + 150, f.imgSplitter.Left)
@@ -147,10 +133,10 @@ Public Class ArranqueTests
     <Fact>
     Public Sub Acerca_de_muestra_titulo_y_version()
         Dim version = ""
-        Dim vistos = EnUI(Sub() Principal().mnuHelpAbout.PerformClick(), New Action(Of Form)(Sub(g)
-                                                                                                 version = CType(g, frmAbout).lblVersion.Text
-                                                                                                 g.Close()
-                                                                                             End Sub))
+        Dim vistos = EnUI(Sub() Principal().mnuHelpAbout.PerformClick(), Con(Of frmAbout)(Sub(g)
+                                                                                              version = g.lblVersion.Text
+                                                                                              g.Close()
+                                                                                          End Sub))
         Assert.Equal({"Acerca de Programador Callavia: "}, vistos)
         Assert.Equal("Versión 2.8.0", version)
     End Sub

@@ -14,7 +14,6 @@ Imports System.Threading
 Public Class ComunicacionTests
     Implements IDisposable
 
-    Private Shared ReadOnly carpeta As String = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)
     Private Shared ReadOnly stubs As String = Path.GetFullPath(Path.Combine(carpeta, "../../../../../stubs"))
     Private Shared ReadOnly enlace As String = Path.Combine(carpeta, "COM9")
     Private Shared ReadOnly llamadas_log As String = Path.Combine(carpeta, "stubs-calls.log")
@@ -100,10 +99,9 @@ Public Class ComunicacionTests
     ' la carpeta del programa, como en frmMain_Load al arrancar desde ella
     Private Shared Function Modelo(ByVal id As Short, ByVal puerto As Short) As frmMain
         activateMainFrame()
-        If Not fMainForm.Visible Then fMainForm.Show()
+        Principal()
         Num_PBX = id
-        clsPBX.setPbxID(id)
-        frmMain.changePBX()
+        CambiarCentral(id)
         fMainForm.controlAIOMenuItems(clsPBX.clsMenuAIO)
         Num_puerto = puerto
         clsPBX.setPortParameters(puerto)
@@ -221,8 +219,7 @@ Public Class ComunicacionTests
     Public Sub Test_LB_informa_la_conexion_de_retorno_y_Test_USB_llama_al_modulo()
         Intercambio("--loopback")
         Dim vistos = EnUI(Sub() Modelo(2, 9).SeleccionarLaCentralInteligenteToolStripMenuItem.PerformClick(),
-                          New Action(Of Form)(Sub(g)
-                                                  Dim c As frmCentral = g
+                          Con(Of frmCentral)(Sub(c)
                                                   c.btnTestLB.PerformClick()
                                                   c.ListBox1.SelectedItem = "Aviu 4.12"
                                                   c.btnTestUSB.PerformClick()

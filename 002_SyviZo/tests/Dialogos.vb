@@ -16,6 +16,10 @@ Imports System.Threading
 Friend Module Dialogos
     Private ReadOnly trabajos As New BlockingCollection(Of Action)
     Private hilo As Thread
+    Private ReadOnly formularios As New List(Of Form)     ' los que manejó Con, para liberarlos
+
+    ' La carpeta del programa (y de las pruebas)
+    Public ReadOnly carpeta As String = IO.Path.GetDirectoryName(GetType(frmMain).Assembly.Location)
 
     Public Function EnUI(ByVal prueba As Action, ByVal ParamArray respuestas() As Object) As List(Of String)
         If hilo Is Nothing Then
@@ -46,7 +50,12 @@ Friend Module Dialogos
                              Using reloj As New System.Windows.Forms.Timer With {.Interval = 100}
                                  AddHandler reloj.Tick, Sub() Responder(vistos, pendientes, atendido)
                                  reloj.Start()
-                                 prueba()
+                                 Try
+                                     prueba()
+                                 Finally
+                                     formularios.ForEach(Sub(f) f.Dispose())      ' no en la finalización
+                                     formularios.Clear()
+                                 End Try
                              End Using
                          Catch ex As Exception
                              fallo = ExceptionDispatchInfo.Capture(ex)
@@ -66,5 +75,40 @@ Friend Module Dialogos
         vistos.Add(f.Text & ": " & If(texto Is Nothing, "", texto.GetValue(f)))
         Dim r As Object = If(pendientes.Count > 0, pendientes.Dequeue(), DialogResult.Cancel)
         If TypeOf r Is DialogResult Then f.DialogResult = r Else f.BeginInvoke(r, f)
+    End Sub
+
+    ' Respuesta que maneja el cuadro como un T; EnUI lo libera al terminar la prueba
+    Public Function Con(Of T As Form)(ByVal accion As Action(Of T)) As Action(Of Form)
+        Return Sub(f)
+                   formularios.Add(f)
+                   accion(f)
+               End Sub
+    End Function
+
+    ' frmMain abierto (lo carga la primera prueba que lo pide): el de My.Forms, como lo abre My.Application
+    Public Function Principal() As frmMain
+        Dim f = Global.SyviZo.My.MyProject.Forms.frmMain
+        If Not f.Visible Then f.Show()
+        Return f
+    End Function
+
+    Public Sub CambiarCentral(ByVal id As Integer)
+        clsPBX.setPbxID(id)
+        activateMainFrame()
+        frmMain.changePBX()      ' árbol, Central y programa de fábrica del modelo
+    End Sub
+
+    ' Llama a un método protegido del control (OnMouseDown, ...), como un evento de Windows
+    Public Sub Evento(ByVal control As Control, ByVal metodo As String, ByVal args As EventArgs)
+        control.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
+    End Sub
+
+    Public Function Palabra(ByVal p As Integer) As Integer
+        Return mem(2 * p) + 256 * mem(2 * p + 1)
+    End Function
+
+    Public Sub Poner(ByVal p As Integer, ByVal v As Integer)
+        mem(2 * p) = v And &HFF
+        mem(2 * p + 1) = v >> 8
     End Sub
 End Module

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Linq
-Imports System.Reflection
 
 ' Recorrer el árbol (trabajo 3): cada clase de nodo, tocada con el mouse, llena la grilla con sus
 ' propiedades, o muestra el panel "sin datos" si es una categoría; las extensiones con sus tres
@@ -10,10 +9,6 @@ Imports System.Reflection
 ' Editar en la grilla (trabajo 4) y ver los valores numéricos (trabajo 5).
 <Collection("mem")>
 Public Class NavegacionTests
-
-    Private Shared Sub Evento(ByVal control As Control, ByVal metodo As String, ByVal args As EventArgs)
-        control.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
-    End Sub
 
     Private Shared Function Nodos(ByVal lista As TreeNodeCollection) As IEnumerable(Of TreeNode)
         Return lista.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(Nodos(n.Nodes)))
@@ -44,20 +39,19 @@ Public Class NavegacionTests
         Dim clases As New HashSet(Of String)
         Dim pestanas As New List(Of String)
         Dim vistos = EnUI(Sub()
-                              Dim f = Global.SyviZo.My.MyProject.Forms.frmMain
-                              If Not f.Visible Then f.Show()
+                              Dim f = Principal()
                               frmMain.saveAndChangePBX(modelo)
                               ' los dos primeros nodos de cada clase (las 4 letras de la clave)
                               For Each grupo In Nodos(f.tvTreeView.Nodes).GroupBy(Function(n) Left(n.Name, 4))
                                   clases.Add(grupo.Key)
                                   For Each n In grupo.Take(2)
-                                      Evento(f.tvTreeView, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+                                      Tocar(f, n)
                                       If Mostrado(f) = "" Then vacios.Add(n.Name & " " & n.Text)
                                   Next
                               Next
                               ' las pestañas de un interno: general, entrantes, salientes
                               Dim interno = Nodos(f.tvTreeView.Nodes).First(Function(n) Left(n.Name, 4) = "intn")
-                              Evento(f.tvTreeView, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(interno, MouseButtons.Left, 1, 0, 0))
+                              Tocar(f, interno)
                               pestanas.Add(Mostrado(f))
                               For x = 0 To f.tabPropiedades.Width Step 4
                                   Dim antes = f.tabPropiedades.SelectedItem.Index
@@ -105,8 +99,7 @@ Public Class NavegacionTests
         Dim servicio, numero As String
         Dim hora As Integer
         Dim vistos = EnUI(Sub()
-                              Dim f = Global.SyviZo.My.MyProject.Forms.frmMain
-                              If Not f.Visible Then f.Show()
+                              Dim f = Principal()
                               frmMain.saveAndChangePBX(1)
                               Tocar(f, f.tvTreeView.Nodes("cent"))
                               Estado.Modificada = False
@@ -123,7 +116,7 @@ Public Class NavegacionTests
                               Assert.True(f.Combo2.Visible)
                               f.Combo2.Text = "25:00"
                               f.ListaPropiedades.Focus()
-                              hora = mem(2 * clsPBX.clsHORA_NOCTURNO) + 256 * mem(2 * clsPBX.clsHORA_NOCTURNO + 1)
+                              hora = Palabra(clsPBX.clsHORA_NOCTURNO)
                               Editar(f, "Versión de software (central inteligente)")
                           End Sub)
         Assert.Equal("Diurno", servicio)

@@ -16,15 +16,6 @@ Public Class PropiedadesTests
         clsPBX.setPbxID(1)
     End Sub
 
-    Private Shared Function Palabra(ByVal p As Integer) As Integer
-        Return mem(2 * p) + 256 * mem(2 * p + 1)
-    End Function
-
-    Private Shared Sub Poner(ByVal p As Integer, ByVal v As Integer)
-        mem(2 * p) = v And &HFF
-        mem(2 * p + 1) = v >> 8
-    End Sub
-
     ' Interno i (base 0) del modelo actual, con los descriptores de clsInterno (num = i + 1)
     Private Shared Function Interno(ByVal i As Integer) As clsInterno
         Dim x As New clsInterno

@@ -49,9 +49,6 @@ class Exchange:
         return data + b'\xff' * (256 - len(data))
 
     def write_page(self, page, data):
-        size = os.fstat(self.fd).st_size
-        if size < page * 256:
-            os.pwrite(self.fd, b'\xff' * (page * 256 - size), size)
         os.pwrite(self.fd, data, page * 256)
 
     def clock(self):
