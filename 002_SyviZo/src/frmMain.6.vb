@@ -516,6 +516,8 @@ SALIDA:
         If Not Editor Is Combo1 Then
             If (KeyAscii >= 48 And KeyAscii <= 57) Or KeyAscii = 42 Then
                 If Not editando_horario Then
+                    ' The key that opened the editor is its first character: the caret goes after it.
+                    CObj(Editor).SelectionStart = Len(Editor.Text)
                 End If
             End If
         End If

@@ -72,20 +72,25 @@ Public Class NavegacionTests
         Evento(f.tvTreeView, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
     End Sub
 
-    ' Doble clic en la columna de valores de la fila con esa etiqueta; devuelve la fila
-    Private Shared Function Editar(ByVal f As frmMain, ByVal etiqueta As String) As Short
+    ' La fila con esa etiqueta, con su celda de valor como celda actual
+    Private Shared Function Fila(ByVal f As frmMain, ByVal etiqueta As String) As Short
         With f.ListaPropiedades
             .Col = 0
-            For fila As Short = 1 To .Rows - 1
-                .Row = fila
+            For n As Short = 1 To .Rows - 1
+                .Row = n
                 If .Text = etiqueta Then
                     .Col = 1
-                    Evento(f.ListaPropiedades, "OnDoubleClick", EventArgs.Empty)
-                    Return fila
+                    Return n
                 End If
             Next
         End With
         Throw New ArgumentException(etiqueta)
+    End Function
+
+    ' Doble clic en la columna de valores de la fila con esa etiqueta; devuelve la fila
+    Private Shared Function Editar(ByVal f As frmMain, ByVal etiqueta As String) As Short
+        Editar = Fila(f, etiqueta)
+        Evento(f.ListaPropiedades, "OnDoubleClick", EventArgs.Empty)
     End Function
 
     Private Shared Function Valor(ByVal f As frmMain, ByVal fila As Short) As String
@@ -127,6 +132,21 @@ Public Class NavegacionTests
         Assert.Equal(2, vistos.Count)
         Assert.Contains("El horario ingresado no es válido", vistos(0))
         Assert.Contains("no es editable", vistos(1))
+    End Sub
+
+    <Fact>
+    Public Sub La_cifra_tecleada_sobre_la_celda_empieza_el_valor_y_las_siguientes_se_agregan()
+        Dim vistos = EnUI(Sub()
+                              Dim f = Principal()
+                              frmMain.saveAndChangePBX(1)
+                              Tocar(f, Nodos(f.tvTreeView.Nodes).First(Function(n) n.Name = "intn 1"))   ' Int. 101
+                              Fila(f, "Candado")
+                              Evento(f.ListaPropiedades, "OnKeyPress", New KeyPressEventArgs("5"c))
+                              f.Text1.SelectedText = "678"                    ' lo que hacen las teclas siguientes
+                              f.ListaPropiedades.Focus()
+                          End Sub)
+        Assert.Empty(vistos)
+        Assert.Equal(&H5678, Palabra(clsPBX.clsCAND_INT + 1))
     End Sub
 
 End Class
