@@ -28,10 +28,7 @@ Partial Module Module1
         c = Split(prop, ",")
         pos = posicion(c, num)
         Select Case c(1)
-            Case "N"
-                ' Relés: las direcciones de clsReleConf son provisionales, no posiciones de mem
-                Return edicion_prop.Cadena_No_asignado
-            Case "L", "L_AT", "L_MP"
+            Case "L", "L_AT", "L_MP", "N"
                 v = valor_lista(c, num)
                 If MostrarPropNum Then Return CStr(v)
                 opciones_lista(c, codigos, textos)
@@ -67,9 +64,9 @@ Partial Module Module1
                 Return CInt(Mid(s, 1, 3)) & "." & CInt(Mid(s, 4, 3)) & "." & CInt(Mid(s, 7, 3)) & "." & CInt(Mid(s, 10, 3))
             Case "DMP"
                 Return CStr(lee_bits(pos, campo(c, 4), campo(c, 5)))
-            Case "TXT"
-                ' Un carácter por palabra, en el byte bajo, hasta un 0 o &HFF
-                For i = 0 To campo(c, 4) - 1
+            Case "TXT", "T"
+                ' Un carácter por palabra, en el byte bajo, hasta un 0 o &HFF (T: campo 3 caracteres)
+                For i = 0 To If(c(1) = "T", campo(c, 3), campo(c, 4)) - 1
                     v = mem(2 * (pos + i))
                     If v = 0 Or v = &HFF Then Exit For
                     calcula_valor_prop &= Chr(v)
@@ -100,7 +97,7 @@ Partial Module Module1
             actual = calcula_valor_prop(prop, num)
             If actual = .Cadena_No_asignado Then actual = ""
             Select Case c(1)
-                Case "L", "L_AT", "L_MP"
+                Case "L", "L_AT", "L_MP", "N"
                     ' flag (filas de tablas de internos) deja escribir el número en la lista
                     opciones_lista(c, codigos, textos)
                     .Lista = textos
@@ -113,11 +110,11 @@ Partial Module Module1
                     .Long_maxima = 5
                     .Lista = New String() {If(actual = "", "00:00", actual), .Cadena_No_asignado}
                     .indice = If(actual = "", 1, 0)
-                Case "FL", "FLN", "IF", "I", "I_NA", "I_VM_NA", "D", "DE", "DI", "IPD"
+                Case "FL", "FLN", "IF", "I", "I_NA", "I_VM_NA", "D", "DE", "DI", "IPD", "T"
                     .Editor = Editor_de_propiedades.TEXT_BOX
                     ' flag (tablas de números, códigos y RALL) admite * como comodín
                     .Admite_asterisco = flag And (c(1) = "D" Or c(1) = "DI")
-                    .Long_maxima = If(c(1).StartsWith("D") Or c(1) = "IPD", campo(c, 4), 3)
+                    .Long_maxima = If(c(1) = "T", campo(c, 3), If(c(1).StartsWith("D") Or c(1) = "IPD", campo(c, 4), 3))
                     If c(1) = "IPD" Then actual = lee_digitos(posicion(c, num), 12)
                     ' La tecla que abrió el editor empieza el texto
                     If valor Like "#" Or (valor = "*" And .Admite_asterisco) Then actual = valor
@@ -140,9 +137,10 @@ Partial Module Module1
             pos = posicion(c, num)
             lo = campo(c, 4)
             hi = campo(c, 5)
+            If c(1) = "N" Then hi = 7
             valor = Trim(valor)
             Select Case c(1)
-                Case "L", "L_AT", "L_MP"
+                Case "L", "L_AT", "L_MP", "N"
                     If valor = "" Then Exit Sub
                     opciones_lista(c, codigos, textos)
                     i = Array.IndexOf(textos, valor)
@@ -207,6 +205,12 @@ Partial Module Module1
                     ElseIf Len(valor) > lo OrElse Not escribe_digitos(pos, lo, valor) Then
                         .Resultado = RESULTADOS_EDICION.VALOR_NO_VALIDO
                     End If
+                Case "T"
+                    ' Un carácter por palabra en los bits lo..hi y, si el texto es más corto que el
+                    ' largo (campo 3), el código de fin (campo 6)
+                    For i = 0 To Math.Min(Len(valor), campo(c, 3) - 1)
+                        escribe_bits(pos + i, lo, hi, If(i < Len(valor), Asc(Mid(valor, i + 1, 1)), campo(c, 6)))
+                    Next
                 Case "IPD"
                     ' 12 dígitos sin puntos, ningún grupo mayor que 255
                     k = 0
@@ -242,7 +246,9 @@ Partial Module Module1
         Return CInt(Val(c(i)))
     End Function
 
+    ' N y T (relés) están en la palabra del campo 2: su campo 3 no es un paso por dueño
     Private Function posicion(ByVal c() As String, ByVal num As Short) As Integer
+        If c(1) = "N" Or c(1) = "T" Then Return campo(c, 2)
         Return campo(c, 2) + campo(c, 3) * (num - 1)
     End Function
 
@@ -319,19 +325,22 @@ Partial Module Module1
     End Function
 
     ' Listas: pares código,texto desde el campo 6 (L, L_AT, L_MP). Un campo final suelto se ignora.
+    ' N: los nombres van desde el campo 8, tras el 7 vacío, y su código es su posición desde 0.
     Private Sub opciones_lista(ByVal c() As String, ByRef codigos() As Integer, ByRef textos() As String)
         Dim i, n As Integer
-        n = (UBound(c) - 5) \ 2 - 1
+        n = If(c(1) = "N", UBound(c) - 8, (UBound(c) - 5) \ 2 - 1)
         ReDim codigos(n), textos(n)
         For i = 0 To n
-            codigos(i) = campo(c, 6 + 2 * i)
-            textos(i) = c(7 + 2 * i)
+            codigos(i) = If(c(1) = "N", i, campo(c, 6 + 2 * i))
+            textos(i) = c(If(c(1) = "N", 8 + i, 7 + 2 * i))
         Next
     End Sub
 
-    ' L_MP no está en mem: refleja el modo de preatención (2 normal = 255, 1 multiempresa = 0)
+    ' L_MP no está en mem: refleja el modo de preatención (2 normal = 255, 1 multiempresa = 0).
+    ' N (relés) lleva su código en el byte bajo, como los caracteres de T.
     Private Function valor_lista(ByVal c() As String, ByVal num As Short) As Integer
         If c(1) = "L_MP" Then Return If(clsPBX.clsPreatMode = 2, 255, 0)
+        If c(1) = "N" Then Return lee_bits(posicion(c, num), 0, 7)
         Return lee_bits(posicion(c, num), campo(c, 4), campo(c, 5))
     End Function
 

@@ -234,4 +234,36 @@ Public Class PropiedadesTests
         Assert.Equal("192.168.1.231", v.calcular_propiedad(1))
     End Sub
 
+    <Fact>
+    Public Sub Reles_N_lista_nombres_por_posicion_y_T_guarda_un_caracter_por_palabra()
+        Dim r As New clsReleConf                       ' fila = relé; columnas Descripcion, Interruptor, Modo
+        Dim grilla As New AxMSFlexGridLib.AxMSFlexGrid
+        Dim celda = Function(fila As Short, col As Short)
+                        r.MostrarPropiedades(grilla)
+                        grilla.Row = fila
+                        grilla.Col = col
+                        Return grilla.Text
+                    End Function
+        Assert.Equal("No asignado", celda(1, 2))
+        r.editar_propiedad(Acciones_de_edicion.Guardar_edicion, "42", 1, 0)
+        Assert.Equal("42", celda(1, 0))
+        Assert.Equal(&HFF34, Palabra(1000))
+        Assert.Equal(&HFFFF, Palabra(1002))            ' el código de fin tras "42"
+
+        r.editar_propiedad(Acciones_de_edicion.Guardar_edicion, "CONMUTADO", 2, 2)
+        Assert.Equal(&HFF02, Palabra(1003))
+        r.editar_propiedad(Acciones_de_edicion.Iniciar_edicion, vbNullChar, 1, 1)
+        Assert.Equal(Editor_de_propiedades.LISTA_FIJA, edicion_prop.Editor)
+        Assert.Equal("Travesía", edicion_prop.Lista(1))
+        Assert.Equal(-1, edicion_prop.indice)
+        Poner(1001, &HFF02)
+        Assert.Equal("Jardín", celda(1, 1))
+        Assert.Equal("CONMUTADO", celda(2, 2))
+        MostrarPropNum = True
+        Assert.Equal("2", celda(2, 2))
+        r.editar_propiedad(Acciones_de_edicion.Guardar_edicion, "Otro", 2, 2)
+        Assert.Equal(RESULTADOS_EDICION.VALOR_NO_VALIDO, edicion_prop.Resultado)
+        Assert.Equal(&HFF02, Palabra(1003))
+    End Sub
+
 End Class
