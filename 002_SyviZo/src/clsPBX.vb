@@ -554,9 +554,7 @@ Public Class clsPBX
                 clsINICIO_AGENDA_IND = &HA00 '2560
                 clsNUM_ENTRADAS_AGENDA_IND = &H31
                 clsNUM_PAGINAS_AGENDA_IND = &H93 '147
-                ' clsINI_PREAT is read here but not assigned in this case. It holds &H5380 (21376)
-                ' only until a model that sets it, such as Selenia 8.24 with 7296, has been
-                ' selected.
+                clsINI_PREAT = &H5380 '21376
                 clsINI_DUR_MSJ_PREAT = clsINI_PREAT
                 clsFIN_DUR_MSJ_PREAT = clsINI_DUR_MSJ_PREAT + 51
                 clsINICIO_LU_PREAT = &H5400
@@ -689,6 +687,7 @@ Public Class clsPBX
                 clsINICIO_AGENDA_IND = &HA00 '2560
                 clsNUM_ENTRADAS_AGENDA_IND = &H31
                 clsNUM_PAGINAS_AGENDA_IND = &H93 '147
+                clsINI_PREAT = &H5380 '21376
                 clsINI_DUR_MSJ_PREAT = clsINI_PREAT
                 clsFIN_DUR_MSJ_PREAT = clsINI_DUR_MSJ_PREAT + 51
                 clsINICIO_LU_PREAT = &H5400

@@ -142,6 +142,26 @@ Public Class ComunicacionTests
         Assert.True(Anotado("le0000 date/time"))
     End Sub
 
+    ' Páginas de preatendedor de cada Tekna elegida tras la Selenia 8.24 (que las tiene en 39-3E):
+    ' se envían desde A8 y se traen desde A7 (duración de mensajes, palabra &H5380)
+    <Theory>
+    <InlineData(1, &HACFF)>
+    <InlineData(6, &HA9FF)>
+    Public Sub Serie_Tekna_elegida_tras_Selenia_envia_y_trae_sus_paginas_de_preatendedor(ByVal id As Short, ByVal hasta As Integer)
+        Intercambio()
+        Dim enviado() As Byte = Nothing
+        EnUI(Sub()
+                 Modelo(2, 9)
+                 Dim f = Modelo(id, 9)
+                 enviado = Patron(&HA800, hasta)
+                 f.mnucentralEP_Click(Nothing, Nothing)
+                 Array.Clear(mem, &HA800, hasta - &HA800 + 1)
+                 f.mnucentralTP_Click(Nothing, Nothing)
+             End Sub, DialogResult.Yes)
+        Igual(enviado, &HA800, hasta, File.ReadAllBytes(memoria))
+        Igual(enviado, &HA800, hasta, mem)
+    End Sub
+
     <Fact>
     Public Sub USB_programa_completo_enviado_vuelve_igual_al_traerlo()
         Dim enviado() As Byte = Nothing
