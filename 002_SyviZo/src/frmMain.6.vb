@@ -459,6 +459,9 @@ SALIDA:
 		' Row and column are kept because the grid's current cell may move before the value is
 		' saved on Leave.
 		col_en_edicion = ListaPropiedades.Col
+		' Turns the digit-overwrite handling in Combo2's KeyDown and KeyPress on for a time, and
+		' off for every other editor.
+		editando_horario = edicion_prop.Edita_hora
 		
 		Select Case edicion_prop.Editor
 			Case Editor_de_propiedades.LISTA_FIJA
@@ -486,8 +489,6 @@ SALIDA:
 				Editor = Combo2
                 'aqui alinea con la fila actual de la grilla
                 Editor.Top = VB6.TwipsToPixelsY(ListaPropiedades.CellTop + VB6.PixelsToTwipsY(ListaPropiedades.Top) - 50)
-                ' Turns on the digit-overwrite handling in Combo2's KeyDown and KeyPress.
-                editando_horario = edicion_prop.Edita_hora
         End Select
         'posiciona el editor
         If Editor Is Nothing Then Exit Sub

@@ -139,6 +139,9 @@ Public Class NavegacionTests
         Dim vistos = EnUI(Sub()
                               Dim f = Principal()
                               frmMain.saveAndChangePBX(1)
+                              Tocar(f, f.tvTreeView.Nodes("cent"))
+                              Editar(f, "Hora de conmutación a nocturno")     ' un horario antes no cambia nada
+                              f.ListaPropiedades.Focus()
                               Tocar(f, Nodos(f.tvTreeView.Nodes).First(Function(n) n.Name = "intn 1"))   ' Int. 101
                               Fila(f, "Candado")
                               Evento(f.ListaPropiedades, "OnKeyPress", New KeyPressEventArgs("5"c))
