@@ -136,8 +136,7 @@ Partial Module Module1
             c = Split(prop, ",")
             pos = posicion(c, num)
             lo = campo(c, 4)
-            hi = campo(c, 5)
-            If c(1) = "N" Then hi = 7
+            hi = bit_alto(c)
             valor = Trim(valor)
             Select Case c(1)
                 Case "L", "L_AT", "L_MP", "N"
@@ -336,12 +335,17 @@ Partial Module Module1
         Next
     End Sub
 
-    ' L_MP no está en mem: refleja el modo de preatención (2 normal = 255, 1 multiempresa = 0).
-    ' N (relés) lleva su código en el byte bajo, como los caracteres de T.
+    ' L_MP no está en mem: refleja el modo de preatención (2 normal = 255, 1 multiempresa = 0)
     Private Function valor_lista(ByVal c() As String, ByVal num As Short) As Integer
         If c(1) = "L_MP" Then Return If(clsPBX.clsPreatMode = 2, 255, 0)
-        If c(1) = "N" Then Return lee_bits(posicion(c, num), 0, 7)
-        Return lee_bits(posicion(c, num), campo(c, 4), campo(c, 5))
+        Return lee_bits(posicion(c, num), campo(c, 4), bit_alto(c))
+    End Function
+
+    ' Último bit del campo (campo 5). N (relés) lleva su código en el byte bajo, como los
+    ' caracteres de T.
+    Private Function bit_alto(ByVal c() As String) As Integer
+        If c(1) = "N" Then Return 7
+        Return campo(c, 5)
     End Function
 
     ' Como al leer el archivo: ModoPreatencion acompaña al modo 2, y el árbol se rehace
