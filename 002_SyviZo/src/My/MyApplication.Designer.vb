@@ -4,7 +4,8 @@ Namespace My
 
         Public Sub New()
             MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
-            Me.IsSingleInstance = True
+            ' Not on Mono: its single-instance check (named pipes) at random breaks the start's link to the X server.
+            Me.IsSingleInstance = Type.GetType("Mono.Runtime") Is Nothing
             Me.EnableVisualStyles = True
             Me.SaveMySettingsOnExit = True
             Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
