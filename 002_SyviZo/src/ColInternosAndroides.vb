@@ -11,13 +11,16 @@ Friend Class colInternosAndroides
 
 
         Dim objNewMember As clsInternoAndroid
-        ' The key is always passed on with no length check, so a key already in use throws and the
-        ' new object is dropped.
         objNewMember = New clsInternoAndroid
 
         'set the properties passed into the method
 
-        mCol.Add(objNewMember, sKey)
+        ' An empty key gives a member that can be reached only by position or enumeration.
+        If Len(sKey) = 0 Then
+            mCol.Add(objNewMember)
+        Else
+            mCol.Add(objNewMember, sKey)
+        End If
 
         'return the object created
         Add = objNewMember

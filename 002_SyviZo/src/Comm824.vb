@@ -185,16 +185,21 @@ Falla_recepcion:
 
                 If Not Leer_pagina(aux) Then
                     If Not Leer_pagina(aux) Then
+                        MSComm1.PortOpen = False
                         Return False
                     End If
                 End If
             Next i
+
+            MSComm1.PortOpen = False
+
         End If
 
         Exit Function
 
 Falla_recepcion:
 
+        Traer_entradas_salidas = False
         If MSComm1.PortOpen = True Then MSComm1.PortOpen = False
 
         MessageBox.Show("Error de comunicación:" & vbCrLf & "No se pudo recibir la programación" & vbCrLf & "de la placa entrada-salida." & reqProg, _
@@ -253,8 +258,8 @@ Falla_recepcion:
     ''' <summary>
     ''' Reads one 256-byte page into mem at page * 256. The steps are: send the command one
     ''' character at a time and check each echo, wait for ACK, read 256 data bytes, then read one
-    ''' checksum byte. Any NAK, wrong echo or timeout raises 513. Because pagina is ByRef, the
-    ''' caller's string is lowercased.
+    ''' checksum byte. Any NAK, wrong echo, wrong checksum or timeout raises 513. Because pagina is
+    ''' ByRef, the caller's string is lowercased.
     ''' </summary>
     Private Function Leer_pagina(ByRef pagina As String) As Boolean
 
@@ -400,8 +405,6 @@ Falla_recepcion:
                 End If
 
             Loop
-
-            LRCC_recibido = byte_LRCC
 
             'reviso correcto funcionamiento
 
@@ -814,6 +817,7 @@ Falla_envio:
 
                 If Not escribir_pagina(aux) Then
                     If Not escribir_pagina(aux) Then
+                        MSComm1.PortOpen = False
                         Return False
                     End If
                 End If
@@ -834,6 +838,7 @@ Falla_envio:
 
 Falla_envio:
 
+        Enviar_entradas_salidas = False
         If MSComm1.PortOpen = True Then MSComm1.PortOpen = False
 
         MessageBox.Show("Error de comunicación:" & vbCrLf & "No se pudo enviar la programación" & vbCrLf & "de la placa entrada-salida." & reqProg, _
@@ -1088,6 +1093,7 @@ Falla_envio:
 
 ErrorComunicacion:
 
+        If MSComm1.PortOpen = True Then MSComm1.PortOpen = False
         testLBOnSerialPort = False
         ' Forces showTestResult to show the reconfiguration message.
         cont_bytes_err = -1
@@ -1358,11 +1364,10 @@ Error_envio_fyh:
             If MSComm1.InBufferCount > 0 Then
                 'convierte en ascii el string recibido
                 buffin = MSComm1.Input
-                If Asc(buffin) = Constantes.NAK Then
-                End If
+                If Asc(buffin) = Constantes.NAK Then Err.Raise(513)
             End If
 
-            If Timer_fin Then Exit Do
+            If Timer_fin Then Err.Raise(513)
 
         Loop Until buffin = Constantes.ACK
         Return True

@@ -31,7 +31,7 @@ Friend Class clsAgendaIndividual
             ' códigos como '01', '02',..
             ' Miclave_num contiene el valor numérico de la clave de la entrada
             ' le sumamos 1 a los obtenido para empezar por el 1
-            Miclave_num = Val(Mid(value, 5, Len(value) - 4) + 1)
+            Miclave_num = Val(Mid(value, 5, Len(value) - 4)) + 1
         End Set
     End Property
 

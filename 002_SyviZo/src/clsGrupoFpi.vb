@@ -19,10 +19,10 @@ Friend Class clsGrupoFpi
         Dim res As String
         res = ""
         
-        ' CShort throws OverflowException above 32767. The loop starts at 1, so it yields limite
-        ' pairs of i + 44544 and i + 100. With limite = 2 the result is ",44545,101,44546,102".
+        ' CShort throws OverflowException above 32767. The loop yields limite + 1 pairs of
+        ' i + 44544 and i + 100. With limite = 1 the result is ",44544,100,44545,101".
         limite = CShort(clsPBX.clsNUM_INTERNOS - 1 + clsPBX.clsIPints)
-        For i = 1 To limite
+        For i = 0 To limite
             res += "," & (i + 44544).ToString & "," & (i + 100).ToString
         Next
         getInternosListWithPrefix = res

@@ -507,9 +507,9 @@ Friend Class clsInterno
 
                             If showInteligente(Miclave_num) = True Then
                                 ' Adding 8 places model 7's intelligent extensions at offsets 8 to
-                                ' 13.
+                                ' 13. The row follows the last one above: 28 for IP, 30 otherwise.
                                 reg = slx_calc_reg(Miclave_num) + 8 'Centrex
-                                p(30) = "Tipo Inteligente,L," & Str(clsDATOS_LG + reg) & ",0,0,2,0,Común,1,Callavia NP36-E,7,Teléfono Inteligente Genérico"
+                                p(If(mvarIsIP, 28, 30)) = "Tipo Inteligente,L," & Str(clsDATOS_LG + reg) & ",0,0,2,0,Común,1,Callavia NP36-E,7,Teléfono Inteligente Genérico"
                             End If
                         Else
                             p(26) = "Categoría de RALL,L," & Str(clsPROG_ESPECIAL2) & ",3,0,2,0,Solo toma líneas del grupo preferido,1,Toma líneas de grupo preferido o del secundario,2,Toma líneas siempre que haya una libre"

@@ -1109,6 +1109,10 @@ Public Class clsPBX
                 clsINICIO_ENT_INT = 8778
                 clsINICIO_ENT_AGENDA = 8810
                 clsINICIO_ENT_NUMERO = 8842
+                ' The same status-memory offsets as Aviu 4.12, inside the 8127-byte file.
+                pbxSMCodeNameOffset = 8001
+                pbxSMSerialNumberOffset = pbxSMCodeNameOffset + 8
+                pbxSMFirmwareVersionOffset = pbxSMSerialNumberOffset + 6
                 ' Extensiones de los ficheros.
                 clsFileExtension = ".208"
                 clsFileLength = 8127
@@ -1754,7 +1758,7 @@ Public Class clsPBX
                 clsFactoryValue6 = &H3FFF
 
                 ' Nombre completo de la PBX
-                clsFullName = s_tkx
+                clsFullName = s_cpp
 
                 ' Flag para el manual de ayuda
                 clsMenuAIO = False
@@ -2297,16 +2301,14 @@ Public Class clsPBX
             ' Str puts a leading space before a non-negative number; Trim removes it so Len counts
             ' only the digits.
             strSubVersion = VB.Trim(Str(My.Application.Info.Version.Major))
-            ' Left("00", 2 - Len) pads a single digit with one zero and adds nothing for two
-            ' digits. A component of 100 or more makes the length negative, and Left raises
-            ' ArgumentException.
-            strReturnVersion = strReturnVersion & VB.Left("00", 2 - Len(strSubVersion)) & strSubVersion & "."
+            ' PadLeft pads a single digit with one zero and adds nothing for two or more digits.
+            strReturnVersion = strReturnVersion & strSubVersion.PadLeft(2, "0"c) & "."
 
             strSubVersion = VB.Trim(Str(My.Application.Info.Version.Minor))
-            strReturnVersion = strReturnVersion & VB.Left("00", 2 - Len(strSubVersion)) & strSubVersion & "."
+            strReturnVersion = strReturnVersion & strSubVersion.PadLeft(2, "0"c) & "."
 
             strSubVersion = VB.Trim(Str(My.Application.Info.Version.Build))
-            strReturnVersion = strReturnVersion & VB.Left("00", 2 - Len(strSubVersion)) & strSubVersion
+            strReturnVersion = strReturnVersion & strSubVersion.PadLeft(2, "0"c)
 
             stoProgrammerVersion = strReturnVersion
         Else

@@ -47,7 +47,8 @@ Partial Friend Class frmMain
             startInfo.UseShellExecute = False
             startInfo.RedirectStandardOutput = False
             startInfo.WindowStyle = ProcessWindowStyle.Hidden
-            newProcess = Diagnostics.Process.Start(startInfo.FileName, cmdParams)
+            startInfo.Arguments = cmdParams
+            newProcess = Diagnostics.Process.Start(startInfo)
             newProcess.WaitForExit()
 
         Catch ex As Exception
@@ -147,10 +148,11 @@ Partial Friend Class frmMain
             ' application folder.
             System.Environment.CurrentDirectory = clsBehavior.appPath
             dummy3 = Shell(jarName, CType(dummy2, AppWinStyle), dummy, milisegundos)
-            ' The send is marked as successful once Shell returns without an exception. The Catch
-            ' below marks it as failed.
+            ' The send is marked as successful once the jar has ended within the time-out (Shell
+            ' then returns 0, and the process id when the time ran out). The Catch below marks it
+            ' as failed.
             If operation = 1 Then
-                Module1.Estado.Central = True 'success writing to the PBX
+                Module1.Estado.Central = (dummy3 = 0) 'success writing to the PBX
             End If
         Catch ex As Exception
             clsBehavior.caught(1, 1, ex, 1)
@@ -282,7 +284,7 @@ Partial Friend Class frmMain
             Me.Enabled = True
             ' The old rxdata file is deleted first, so Abrir_archivo can only load what this
             ' transfer received. If it cannot be deleted, nothing is received.
-            If Not cleanDataFile(True) Then Exit Sub
+            If Not cleanDataFile(True) Then Actualiza_estado() : Exit Sub
             invokeUSBModule(0) 'modo recepcion de datos
             Me.Show()
             If clsPBX.getPbxID() = PBXs.TELEPROEX Then
@@ -357,8 +359,8 @@ Partial Friend Class frmMain
             ' from a file that was rejected.
             If update_preat_info Then
                 'Read Mensaje 1
-                min1 = DataBuffer(35) * 255 + DataBuffer(36)
-                min2 = DataBuffer(37) * 255 + DataBuffer(38)
+                min1 = DataBuffer(35) * 256 + DataBuffer(36)
+                min2 = DataBuffer(37) * 256 + DataBuffer(38)
                 tmp = min1 / 10.0
                 tmp2 = min2 / 10.0
                 ' Str puts a leading space before non-negative numbers, which TrimStart removes.
@@ -473,7 +475,7 @@ Partial Friend Class frmMain
     Private Sub Enviar_fecha_y_hora()
         Dim date_time As String
         Dim date2, time2 As String
-        date_time = Now.ToString("dd/MM/yyyy HH:mm:ss")
+        date_time = Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
         ' "dd/MM/yyyy HH:mm:ss" gives 19 characters: the date fills positions 0 to 9, a space sits
         ' at 10, and the time fills 11 to 18.
         date2 = date_time.Substring(0, 10)

@@ -141,8 +141,8 @@ Partial Friend Class frmMain
     Public Sub activatePortSelection(ByVal allowTest As Boolean)
         Dim eventRecipient As Object = Nothing
         Dim eventArgs As EventArgs = Nothing
-        allowPortTest = allowTest
         puertoComunicacion_Click()
+        allowPortTest = allowTest
     End Sub
 
 
@@ -308,8 +308,8 @@ Partial Friend Class frmMain
 
 
             ' FileMode.Open throws if the file is missing. The Catch block then re-enables the
-            ' form and restores the cursor.
-            Dim fs As New IO.FileStream(filename, IO.FileMode.Open)
+            ' form and restores the cursor. Read access alone, so a read-only file opens too.
+            Dim fs As New IO.FileStream(filename, IO.FileMode.Open, IO.FileAccess.Read)
             Dim b(fs.Length - 1) As Byte
             Dim rInt As Integer = fs.Read(b, 0, CInt(fs.Length))
             fs.Close()
@@ -454,7 +454,7 @@ Partial Friend Class frmMain
 
                 tmpstr = ""
 
-                tmpstr = Hex(Asc(Mid$(txt, counter + 2, 1))) & Hex(Asc(Mid$(txt, counter + 1, 1)))
+                tmpstr = fillupBCD(Hex(Asc(Mid$(txt, counter + 2, 1)))) & fillupBCD(Hex(Asc(Mid$(txt, counter + 1, 1))))
                 If (tmpstr.Equals("FFFF") Or tmpstr.Equals("0000")) Then
                     clsPBX.clsPreatMode = &H2S
                     ModoPreatencion = True

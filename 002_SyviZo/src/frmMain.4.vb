@@ -30,6 +30,7 @@ Partial Friend Class frmMain
 
         Dim tmp1 As String
         Dim versionstring As String = ""
+        Dim archivo As IO.StreamWriter = Nothing
 
         pos = 0
         j = 0
@@ -79,7 +80,7 @@ Partial Friend Class frmMain
                 Me.Enabled = False
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-                Dim archivo As New IO.StreamWriter(filepath, False, System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
+                archivo = New IO.StreamWriter(filepath, False, System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
 
                 pbxProgID = clsPBX.getProgrammerName
 
@@ -93,21 +94,20 @@ Partial Friend Class frmMain
 
                 'Elimino el espacio
                 tmp1 = Trim(Str((My.Application.Info.Version.Major)))
-                ' Str puts a leading space before positive numbers, so Trim comes first. Left pads
-                ' to two digits: Major 3 gives "03". A part of 100 or more makes the length
-                ' negative, and Left throws into the Catch.
-                pbxProgID = pbxProgID & VB.Left("00", 2 - Len(tmp1)) & tmp1
-                versionstring = versionstring & VB.Left("00", 2 - Len(tmp1)) & tmp1 & "."
+                ' Str puts a leading space before positive numbers, so Trim comes first. PadLeft
+                ' pads to two digits: Major 3 gives "03". A part of 100 or more keeps its three.
+                pbxProgID = pbxProgID & tmp1.PadLeft(2, "0"c)
+                versionstring = versionstring & tmp1.PadLeft(2, "0"c) & "."
 
                 'punto
                 tmp1 = Trim(Str((My.Application.Info.Version.Minor)))
-                pbxProgID = pbxProgID & VB.Left("00", 2 - Len(tmp1)) & tmp1
-                versionstring = versionstring & VB.Left("00", 2 - Len(tmp1)) & tmp1 & "."
+                pbxProgID = pbxProgID & tmp1.PadLeft(2, "0"c)
+                versionstring = versionstring & tmp1.PadLeft(2, "0"c) & "."
 
                 'punto
                 tmp1 = Trim(Str((My.Application.Info.Version.Build)))
-                pbxProgID = pbxProgID & VB.Left("00", 2 - Len(tmp1)) & tmp1
-                versionstring = versionstring & VB.Left("00", 2 - Len(tmp1)) & tmp1
+                pbxProgID = pbxProgID & tmp1.PadLeft(2, "0"c)
+                versionstring = versionstring & tmp1.PadLeft(2, "0"c)
 
                 clsPBX.stoProgrammerVersion = versionstring
 
@@ -206,6 +206,8 @@ Partial Friend Class frmMain
             End If
 
         Catch ex As Exception
+            ' A write that fails after the file was created still releases it.
+            If archivo IsNot Nothing Then archivo.Close()
             Me.Enabled = True
             clsBehavior.caught(1, 1, ex, 4)
             Me.Cursor = System.Windows.Forms.Cursors.Default

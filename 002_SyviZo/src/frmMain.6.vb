@@ -199,7 +199,8 @@ Partial Friend Class frmMain
 		' replacing a selected run.
 		Combo2.SelectionLength = 0
 		
-		If KeyCode = 46 Then KeyCode = 0
+		' Delete is cancelled, so the time keeps its fixed layout.
+		If KeyCode = 46 Then eventArgs.Handled = True
 		If KeyCode = 8 Then
 			If Combo2.SelectionStart > 0 Then
 				Combo2.SelectionStart = Combo2.SelectionStart - 1
@@ -337,11 +338,12 @@ SALIDA:
 		
 		Select Case KeyCode
 			Case System.Windows.Forms.Keys.Escape
+				' The flag tells editor_lost_focus, which runs when the editor loses focus, to
+				' drop the value instead of saving it. It is set first: hiding the focused editor
+				' can already move the focus.
+				sale_con_escape = True
 				Editor.Visible = False
 				Editor.Enabled = False
-				' The flag tells editor_lost_focus, which runs when the editor loses focus, to
-				' drop the value instead of saving it.
-				sale_con_escape = True
 			Case System.Windows.Forms.Keys.Enter
 				Editor.Visible = False
 				Editor.Enabled = False
@@ -551,7 +553,9 @@ SALIDA:
 	
 	Private Sub ListaPropiedades_Scroll(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ListaPropiedades.Scroll
 		' The editor is placed once from the cell's position and does not follow a scroll, so
-		' scrolling saves the pending value and closes the editor.
+		' scrolling saves the pending value and closes the editor. With no editor open there is
+		' nothing to save.
+		If Editor Is Nothing OrElse Not Editor.Visible Then Exit Sub
 		sale_con_escape = False 'lleva el valor también
 		editor_lost_focus()
 	End Sub

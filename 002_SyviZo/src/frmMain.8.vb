@@ -123,7 +123,7 @@ Partial Friend Class frmMain
         Dim canthex As Integer
 
         valor = mem(pos_mem)
-        canthex = Asc(valor)
+        canthex = valor
         Return canthex
     End Function
 
@@ -607,11 +607,11 @@ Partial Friend Class frmMain
 
     ''' <summary>
     ''' VisibleChanged fires on both showing and hiding. With enable_pbx_config_onstartup set, the
-    ''' exchange selection opens on each change, not only at startup.
+    ''' exchange selection opens when the form is shown, not when it is hidden or closed.
     ''' </summary>
     Private Sub frmMain_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         Call relocateComponents()
-        If clsBehavior.enable_pbx_config_onstartup Then activatePBXSelection()
+        If clsBehavior.enable_pbx_config_onstartup And Me.Visible Then activatePBXSelection()
     End Sub
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click

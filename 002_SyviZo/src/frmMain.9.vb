@@ -179,7 +179,6 @@ Partial Friend Class frmMain
         Dim cad_cmd As String
 
         cad_cmd = "control javacpl.cpl"
-        cad_cmd = "control"
         Try
             ' With Wait False, Shell returns at once and the timeout has no effect, so the window
             ' is maximized while the launched program is still opening.

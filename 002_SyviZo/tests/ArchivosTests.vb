@@ -52,7 +52,9 @@ Public Class ArchivosTests
                                 fMainForm.mnuGuardarComo.PerformClick()
                                 Assert.Equal(ruta & ".tkn", Estado.Archivo)   ' el diálogo agrega la extensión
                                 Programa_de_fabrica()
-                                fMainForm.mnuFileOpen.PerformClick()
+                                Using otro As New FileStream(ruta & ".tkn", FileMode.Open, FileAccess.Read, FileShare.Read)
+                                    fMainForm.mnuFileOpen.PerformClick()        ' otro programa lo lee a la vez
+                                End Using
                                 Assert.Equal(antes, mem)
                                 Assert.Equal(ORIGEN_PROGRAMA.OP_ARCHIVO, Estado.Programa)
                                 Assert.False(PreatByVoiceMail)     ' el byte de modo de la fábrica no pide VoiceMail
@@ -112,6 +114,22 @@ Public Class ArchivosTests
                                 Assert.Equal(b.Skip(64), mem.Take(b.Length - 64))
                             End Sub, Archivo(ruta), Archivo(ruta), DialogResult.OK)
         Assert.StartsWith("Programador Callavia: Este archivo no contiene el número de serie", vistos(2))
+    End Sub
+
+    <Fact>
+    Public Sub Numero_de_serie_del_Aviu_2_8_se_lee_tambien_despues_de_una_CIO()
+        Dim ruta = Path.Combine(carpeta, "aviu.208")
+        Probar(Sub()
+                   CambiarCentral(5)
+                   CambiarCentral(4)
+                   ' en el archivo, desde 8001: código "208-" (bytes por pares invertidos) y número de serie
+                   Dim desde = 8000 - 64
+                   Array.Copy(Text.Encoding.ASCII.GetBytes("02-8"), 0, mem, desde, 4)
+                   mem(desde + 8) = &H1 : mem(desde + 11) = &H23 : mem(desde + 10) = &H45
+                   fMainForm.mnuGuardarComo.PerformClick()
+                   fMainForm.mnuFileOpen.PerformClick()
+                   Assert.Equal("12345", clsPBX.pbxSMSerialNumber)
+               End Sub, Archivo(ruta), Archivo(ruta))
     End Sub
 
     <Fact>
@@ -189,12 +207,16 @@ Public Class ArchivosTests
     Public Sub Tabla_de_internos_y_validacion_informan_un_flexible_repetido()
         Dim vistos = Probar(Sub()
                                 Poner(clsPBX.clsNUM_FLEXIBLE + 5, &HF100)
+                                Poner(clsPBX.clsINI_VM_PORTS, 5)                  ' VoiceMail en el 105: entrantes "0" de día, "1" de noche
+                                mem(41) = Asc("0") : mem(43) = Asc("1")
                                 fMainForm.TablaDeInternosbaseflexibleToolStripMenuItem.PerformClick()
                                 Assert.Contains("105 [100]", Clipboard.GetText())     ' la tabla queda en el portapapeles
                                 fMainForm.ValidarConfiguraciónToolStripMenuItem.PerformClick()
                             End Sub, DialogResult.OK, DialogResult.OK)
         Assert.StartsWith("Validación de configuración: FLEXIBLE 100 repetido en BASE 105" & vbNewLine & "FLEXIBLE 100 repetido en BASE 100", vistos(1))
         Assert.Contains("Sistema PBX: 96 internos.", vistos(1))
+        Assert.Contains("El puerto de VoiceMail 105 tiene configurada llamadas entrantes en nocturno.", vistos(1))
+        Assert.DoesNotContain("en diurno", vistos(1))
     End Sub
 
     <Fact>

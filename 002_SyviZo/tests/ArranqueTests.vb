@@ -104,6 +104,21 @@ Public Class ArranqueTests
     End Sub
 
     <Fact>
+    Public Sub Seleccion_de_central_al_arrancar_no_se_abre_al_ocultar_la_ventana()
+        Dim vistos = EnUI(Sub()
+                              Dim f = Principal()
+                              clsBehavior.enable_pbx_config_onstartup = True
+                              Try
+                                  f.Hide()
+                                  f.Show()
+                              Finally
+                                  clsBehavior.enable_pbx_config_onstartup = False
+                              End Try
+                          End Sub)
+        Assert.Equal({"Central inteligente y puerto de comunicación: "}, vistos)     ' sólo al mostrarla
+    End Sub
+
+    <Fact>
     Public Sub Barras_de_herramientas_y_estado_se_ocultan_y_el_divisor_se_arrastra()
         Assert.Empty(EnUI(Sub()
                               Dim f = Principal()
@@ -164,7 +179,7 @@ Public Class ArranqueTests
     <Fact>
     Public Sub Ayuda_abre_la_referencia_rapida_el_panel_de_Java_y_la_informacion_del_sistema()
         Assert.Equal("xdg-open " & Path.Combine(carpeta, "SyviZoHelp.chm"), Llamada(Function(f) f.ContenidosonlineToolStripMenuItem))
-        Assert.Equal("control", Llamada(Function(f) f.PanelDeControlDeJavaToolStripMenuItem))
+        Assert.Equal("control javacpl.cpl", Llamada(Function(f) f.PanelDeControlDeJavaToolStripMenuItem))
         Assert.Equal("msinfo32", Llamada(Function(f) f.IToolStripMenuItem))
     End Sub
 

@@ -22,7 +22,9 @@ Public Class ComunicacionTests
     Private proceso As Process
 
     ' Un par guionado para las reglas del protocolo: "eco" responde mal el primer eco; "nak" hace
-    ' eco del comando de escritura y su ACK, y contesta NAK a la página (256 bytes y su suma).
+    ' eco del comando de escritura y su ACK, y contesta NAK a la página (256 bytes y su suma);
+    ' "suma" manda tras el ACK del comando de lectura una página con una suma equivocada; "hora"
+    ' hace eco de todo y contesta NAK a cada décimo byte (la suma de la fecha y hora).
     Private Const GUION_PAR As String =
         "import os, sys, tty" & vbLf &
         "m, s = os.openpty(); tty.setraw(s)" & vbLf &
@@ -32,7 +34,8 @@ Public Class ComunicacionTests
         "    for b in os.read(m, 512):" & vbLf &
         "        n += 1" & vbLf &
         "        if sys.argv[2] == 'eco': os.write(m, b'x')" & vbLf &
-        "        elif n <= 6: os.write(m, bytes([b]) + b'\x06' * (n == 6))" & vbLf &
+        "        elif sys.argv[2] == 'hora': os.write(m, bytes([b]) if n % 10 else b'\x15')" & vbLf &
+        "        elif n <= 6: os.write(m, bytes([b]) + (b'\x06' + b'\x01' * 257 * (sys.argv[2] == 'suma')) * (n == 6))" & vbLf &
         "        elif n == 263: os.write(m, b'\x15')" & vbLf
 
     Shared Sub New()
@@ -88,6 +91,11 @@ Public Class ComunicacionTests
             Thread.Sleep(50)
         Next
         Return False
+    End Function
+
+    ' El Comm824 de My.Forms, el que usan los menús
+    Private Shared Function Comm() As Comm824
+        Return Global.SyviZo.My.MyProject.Forms.Comm824
     End Function
 
     ' Los programas java que abrió el programa, en orden
@@ -211,6 +219,8 @@ Public Class ComunicacionTests
                               f.mnucentralECMIO_Click(Nothing, Nothing)
                               Array.Clear(mem, 0, mem.Length)
                               f.mnucentralTCMIO_Click(Nothing, Nothing)
+                              Assert.True(Comm().Traer_entradas_salidas())
+                              Assert.False(Comm().MSComm1.PortOpen)     ' cierra su puerto
                           End Sub, DialogResult.Yes)
         Assert.Single(vistos)
         Igual(enviado, ini, ini + 2559, File.ReadAllBytes(memoria))
@@ -312,10 +322,35 @@ Public Class ComunicacionTests
                               Dim f = Modelo(6, 9)
                               reloj = Stopwatch.StartNew()
                               f.mnucentralECMIO_Click(Nothing, Nothing)
+                              reloj.Stop()
                               Assert.Equal("CENTRAL: IO no actualizada", fMainForm.sbStatusBar.Items(2).Text)
+                              Assert.False(Comm().Enviar_entradas_salidas())   ' el que llama ve el fallo
                           End Sub, DialogResult.Yes)
         Assert.InRange(reloj.ElapsedMilliseconds, 0, 1800)   ' no es el vencimiento (2000 ms)
-        Assert.Equal(2, vistos.Count)
+        Assert.Equal(3, vistos.Count)
         Assert.StartsWith("Programador Callavia (Error): Error de comunicación:" & vbCrLf & "No se pudo enviar la programación" & vbCrLf & "de la placa entrada-salida.", vistos(1))
+    End Sub
+
+    <Fact>
+    Public Sub Suma_equivocada_de_la_pagina_corta_la_lectura_sin_cargarla()
+        Par("suma")
+        Dim antes() As Byte = Nothing
+        Dim vistos = EnUI(Sub()
+                              Dim f = Modelo(6, 9)
+                              antes = mem.Clone()
+                              f.mnucentralTCMIO_Click(Nothing, Nothing)
+                              Assert.False(Comm().Traer_entradas_salidas())    ' el que llama ve el fallo
+                          End Sub)
+        Assert.Equal(2, vistos.Count)
+        Assert.StartsWith("Programador Callavia (Error): Error de comunicación:" & vbCrLf & "No se pudo recibir la programación" & vbCrLf & "de la placa entrada-salida.", vistos(0))
+        Assert.Equal(antes, mem)
+    End Sub
+
+    <Fact>
+    Public Sub NAK_a_la_suma_de_fecha_y_hora_avisa_el_error()
+        Par("hora")
+        Dim vistos = EnUI(Sub() Modelo(1, 9).mnucentralEHPC_Click(Nothing, Nothing), DialogResult.Yes)
+        Assert.Equal(2, vistos.Count)
+        Assert.StartsWith("Programador Callavia (Error): Error de comunicación:" & vbCrLf & "No se pudo enviar la programación" & vbCrLf & "de la fecha y hora a la central.", vistos(1))
     End Sub
 End Class

@@ -119,9 +119,14 @@ Public Class NavegacionTests
                               Assert.Equal("Diurno", Valor(f, fila))
                               Editar(f, "Hora de conmutación a nocturno")     ' hh:mm
                               Assert.True(f.Combo2.Visible)
+                              Dim supr As New KeyEventArgs(Keys.Delete)
+                              Evento(f.Combo2, "OnKeyDown", supr)
+                              Assert.True(supr.Handled)                       ' Supr no borra en el horario
                               f.Combo2.Text = "25:00"
                               f.ListaPropiedades.Focus()
                               hora = Palabra(clsPBX.clsHORA_NOCTURNO)
+                              ' desplazar la grilla con el editor ya cerrado no vuelve a guardar
+                              Evento(f.ListaPropiedades, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120))
                               Editar(f, "Versión de software (central inteligente)")
                           End Sub)
         Assert.Equal("Diurno", servicio)
@@ -132,6 +137,15 @@ Public Class NavegacionTests
         Assert.Equal(2, vistos.Count)
         Assert.Contains("El horario ingresado no es válido", vistos(0))
         Assert.Contains("no es editable", vistos(1))
+    End Sub
+
+    <Fact>
+    Public Sub Internos_virtuales_y_Android_agregados_sin_clave_quedan_todos()
+        Dim virtuales As New colInternosVirtuales, androides As New colInternosAndroides
+        virtuales.Add() : virtuales.Add()
+        androides.Add() : androides.Add()
+        Assert.Equal(2, virtuales.Count)
+        Assert.Equal(2, androides.Count)
     End Sub
 
     <Fact>

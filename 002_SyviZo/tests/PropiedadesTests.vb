@@ -71,6 +71,12 @@ Public Class PropiedadesTests
         guarda_propiedad("999", prop, 2)
         Assert.Equal(RESULTADOS_EDICION.BASE_NO_VALIDO, edicion_prop.Resultado)
         Assert.Equal(2, Palabra(pos))
+
+        Dim fpi As New clsGrupoFpi With {.Miclave = "gfpi 0"}     ' frente de portero: también el 100
+        fpi.MostrarPropiedades(New AxMSFlexGridLib.AxMSFlexGrid)
+        fpi.editar_propiedad(Acciones_de_edicion.Guardar_edicion, "100", 1)
+        Assert.Equal(RESULTADOS_EDICION.VALIDO, edicion_prop.Resultado)
+        Assert.Equal(&HAE00, Palabra(clsPBX.clsINICIO_FPI))
     End Sub
 
     <Fact>
