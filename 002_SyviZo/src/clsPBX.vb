@@ -1109,10 +1109,6 @@ Public Class clsPBX
                 clsINICIO_ENT_INT = 8778
                 clsINICIO_ENT_AGENDA = 8810
                 clsINICIO_ENT_NUMERO = 8842
-                ' The same status-memory offsets as Aviu 4.12, inside the 8127-byte file.
-                pbxSMCodeNameOffset = 8001
-                pbxSMSerialNumberOffset = pbxSMCodeNameOffset + 8
-                pbxSMFirmwareVersionOffset = pbxSMSerialNumberOffset + 6
                 ' Extensiones de los ficheros.
                 clsFileExtension = ".208"
                 clsFileLength = 8127

@@ -117,22 +117,6 @@ Public Class ArchivosTests
     End Sub
 
     <Fact>
-    Public Sub Numero_de_serie_del_Aviu_2_8_se_lee_tambien_despues_de_una_CIO()
-        Dim ruta = Path.Combine(carpeta, "aviu.208")
-        Probar(Sub()
-                   CambiarCentral(5)
-                   CambiarCentral(4)
-                   ' en el archivo, desde 8001: código "208-" (bytes por pares invertidos) y número de serie
-                   Dim desde = 8000 - 64
-                   Array.Copy(Text.Encoding.ASCII.GetBytes("02-8"), 0, mem, desde, 4)
-                   mem(desde + 8) = &H1 : mem(desde + 11) = &H23 : mem(desde + 10) = &H45
-                   fMainForm.mnuGuardarComo.PerformClick()
-                   fMainForm.mnuFileOpen.PerformClick()
-                   Assert.Equal("12345", clsPBX.pbxSMSerialNumber)
-               End Sub, Archivo(ruta), Archivo(ruta))
-    End Sub
-
-    <Fact>
     Public Sub Prog_de_fabrica_completa_solo_tras_confirmar()
         Dim vistos = Probar(Sub()
                                 Poner(clsPBX.clsNUM_FLEXIBLE + 5, &HF999)

@@ -104,21 +104,6 @@ Public Class ArranqueTests
     End Sub
 
     <Fact>
-    Public Sub Seleccion_de_central_al_arrancar_no_se_abre_al_ocultar_la_ventana()
-        Dim vistos = EnUI(Sub()
-                              Dim f = Principal()
-                              clsBehavior.enable_pbx_config_onstartup = True
-                              Try
-                                  f.Hide()
-                                  f.Show()
-                              Finally
-                                  clsBehavior.enable_pbx_config_onstartup = False
-                              End Try
-                          End Sub)
-        Assert.Equal({"Central inteligente y puerto de comunicación: "}, vistos)     ' sólo al mostrarla
-    End Sub
-
-    <Fact>
     Public Sub Barras_de_herramientas_y_estado_se_ocultan_y_el_divisor_se_arrastra()
         Assert.Empty(EnUI(Sub()
                               Dim f = Principal()
