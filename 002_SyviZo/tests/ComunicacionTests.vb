@@ -298,18 +298,23 @@ Public Class ComunicacionTests
         Assert.Equal(ORIGEN_PROGRAMA.OP_FABRICA, Estado.Programa)
     End Sub
 
-    <Fact>
-    Public Sub Eco_equivocado_corta_la_lectura_sin_esperar()
-        Par("eco")
+    ' Un eco equivocado, o una página cuya suma no es la de sus bytes
+    <Theory>
+    <InlineData("eco")>
+    <InlineData("suma")>
+    Public Sub Eco_o_suma_equivocados_cortan_la_lectura_sin_esperar_ni_cargarla(ByVal modo As String)
+        Par(modo)
         Dim antes() As Byte = Nothing, reloj As Stopwatch = Nothing
         Dim vistos = EnUI(Sub()
                               Dim f = Modelo(6, 9)
                               antes = mem.Clone()
                               reloj = Stopwatch.StartNew()
                               f.mnucentralTCMIO_Click(Nothing, Nothing)
+                              reloj.Stop()
+                              Assert.False(Comm().Traer_entradas_salidas())    ' el que llama ve el fallo
                           End Sub)
         Assert.InRange(reloj.ElapsedMilliseconds, 0, 1000)   ' no es el vencimiento (1200 ms)
-        Assert.Single(vistos)
+        Assert.Equal(2, vistos.Count)
         Assert.StartsWith("Programador Callavia (Error): Error de comunicación:" & vbCrLf & "No se pudo recibir la programación" & vbCrLf & "de la placa entrada-salida.", vistos(0))
         Assert.Equal(antes, mem)
     End Sub
@@ -329,21 +334,6 @@ Public Class ComunicacionTests
         Assert.InRange(reloj.ElapsedMilliseconds, 0, 1800)   ' no es el vencimiento (2000 ms)
         Assert.Equal(3, vistos.Count)
         Assert.StartsWith("Programador Callavia (Error): Error de comunicación:" & vbCrLf & "No se pudo enviar la programación" & vbCrLf & "de la placa entrada-salida.", vistos(1))
-    End Sub
-
-    <Fact>
-    Public Sub Suma_equivocada_de_la_pagina_corta_la_lectura_sin_cargarla()
-        Par("suma")
-        Dim antes() As Byte = Nothing
-        Dim vistos = EnUI(Sub()
-                              Dim f = Modelo(6, 9)
-                              antes = mem.Clone()
-                              f.mnucentralTCMIO_Click(Nothing, Nothing)
-                              Assert.False(Comm().Traer_entradas_salidas())    ' el que llama ve el fallo
-                          End Sub)
-        Assert.Equal(2, vistos.Count)
-        Assert.StartsWith("Programador Callavia (Error): Error de comunicación:" & vbCrLf & "No se pudo recibir la programación" & vbCrLf & "de la placa entrada-salida.", vistos(0))
-        Assert.Equal(antes, mem)
     End Sub
 
     <Fact>
