@@ -7,7 +7,7 @@ using System.Runtime.InteropServices.ComTypes;
 using System.Runtime.InteropServices;
 using System.Threading;
 
-internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_Event, IDisposable
+internal sealed class __mcFreeSubClass_EventProvider : __mcFreeSubClass_Event, IDisposable
 {
     /// <summary>
     /// Runs lazily on the first subscription, and again after the last handler has been removed. It
@@ -23,7 +23,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         // field is assigned, so the next add tries again.
         m_ConnectionPointContainer.FindConnectionPoint(ref IID_ISubClassEvent, out tmp);
 
-        m_ConnectionPoint = (IConnectionPoint)tmp;
+        m_ConnectionPoint = tmp;
         m_aEventSinkHelpers = new ArrayList();
     }
 
@@ -47,7 +47,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     {
         // Locking on this serializes every add and remove, because they share the helper list and
         // the connection point.
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_ConnectionPoint == null)
@@ -65,7 +65,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -75,7 +75,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void remove_SubWndProc(__mcFreeSubClass_SubWndProcEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_aEventSinkHelpers != null)
@@ -119,7 +119,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -128,7 +128,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void add_MouseProc(__mcFreeSubClass_MouseProcEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_ConnectionPoint == null)
@@ -145,7 +145,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -155,7 +155,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void remove_MouseProc(__mcFreeSubClass_MouseProcEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_aEventSinkHelpers != null)
@@ -187,7 +187,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -197,7 +197,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void add_KeyBoardProc(__mcFreeSubClass_KeyBoardProcEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_ConnectionPoint == null)
@@ -214,7 +214,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -224,7 +224,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void remove_KeyBoardProc(__mcFreeSubClass_KeyBoardProcEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_aEventSinkHelpers != null)
@@ -256,7 +256,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -266,7 +266,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void add_CallWndProc(__mcFreeSubClass_CallWndProcEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_ConnectionPoint == null)
@@ -283,7 +283,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -293,7 +293,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void remove_CallWndProc(__mcFreeSubClass_CallWndProcEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_aEventSinkHelpers != null)
@@ -325,7 +325,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -334,7 +334,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void add_Timer(__mcFreeSubClass_TimerEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_ConnectionPoint == null)
@@ -351,7 +351,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -361,7 +361,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     /// </summary>
     public void remove_Timer(__mcFreeSubClass_TimerEventHandler handler)
     {
-        System.Threading.Monitor.Enter(this);
+        Monitor.Enter(this);
         try
         {
             if (m_aEventSinkHelpers != null)
@@ -393,7 +393,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
         }
         finally
         {
-            System.Threading.Monitor.Exit(this);
+            Monitor.Exit(this);
         }
     }
 
@@ -408,7 +408,7 @@ internal sealed partial class __mcFreeSubClass_EventProvider : __mcFreeSubClass_
     }
     public void Dispose()
     {
-        System.GC.SuppressFinalize(this);
+        GC.SuppressFinalize(this);
     }
 }
 }
