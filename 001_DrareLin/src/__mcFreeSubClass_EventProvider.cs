@@ -18,10 +18,10 @@ internal sealed class __mcFreeSubClass_EventProvider : __mcFreeSubClass_Event, I
     {
         IConnectionPoint tmp;
 
-        Guid IID_ISubClassEvent = new Guid("{FC9D4E05-0782-4132-BA4D-FD0CDD1CEB4E}");
+        Guid eventInterfaceIid = new Guid("{FC9D4E05-0782-4132-BA4D-FD0CDD1CEB4E}");
         // If the component has no connection point for this interface, this throws before any
         // field is assigned, so the next add tries again.
-        m_ConnectionPointContainer.FindConnectionPoint(ref IID_ISubClassEvent, out tmp);
+        m_ConnectionPointContainer.FindConnectionPoint(ref eventInterfaceIid, out tmp);
 
         m_ConnectionPoint = tmp;
         m_aEventSinkHelpers = new ArrayList();
