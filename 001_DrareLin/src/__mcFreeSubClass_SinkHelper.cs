@@ -4,8 +4,8 @@ namespace DrareLin
     /// The sink __mcFreeSubClass_EventProvider advises for one handler: the component calls its
     /// __mcFreeSubClass methods, and each calls the handler stored in its slot, if any.
     /// </summary>
-    [global::System.Runtime.InteropServices.TypeLibType(16)]
-    [global::System.Runtime.InteropServices.ClassInterface((short) 0)]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
+    [global::System.Runtime.InteropServices.ClassInterface(global::System.Runtime.InteropServices.ClassInterfaceType.None)]
     internal sealed class __mcFreeSubClass_SinkHelper : global::DrareLin.__mcFreeSubClass
     {
         public int m_dwCookie;

@@ -60,7 +60,7 @@ namespace DrareLin
     /// one __mcFreeSubClass_EventProvider.Init looks up.
     /// </summary>
     [global::System.Runtime.InteropServices.Guid("FC9D4E05-0782-4132-BA4D-FD0CDD1CEB4E")]
-    [global::System.Runtime.InteropServices.InterfaceType((short) 2)]
+    [global::System.Runtime.InteropServices.InterfaceType(global::System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
     [global::System.Runtime.InteropServices.TypeLibType(4240)]
     [global::System.Runtime.InteropServices.ComImport]
     public interface __mcFreeSubClass
@@ -87,7 +87,7 @@ namespace DrareLin
     /// mcFreeSubClassClass implements it without any.
     /// </summary>
     [global::System.Runtime.InteropServices.ComEventInterface(typeof(global::DrareLin.__mcFreeSubClass), typeof(global::DrareLin.__mcFreeSubClass_EventProvider))]
-    [global::System.Runtime.InteropServices.TypeLibType(16)]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     [global::System.Runtime.InteropServices.ComVisible(false)]
     public interface __mcFreeSubClass_Event
     {

@@ -2,9 +2,9 @@ namespace DrareLin
 {
     /// <summary>mcFreeSubClassClass. This class supports implementation of mcFreeSubClass and __mcFreeSubClass_Event</summary>
     [global::System.Runtime.InteropServices.Guid("0D60AF92-A434-48E6-814A-B50AE197BF30")]
-    [global::System.Runtime.InteropServices.TypeLibType(32)]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FControl)]
     [global::System.Runtime.InteropServices.ComSourceInterfaces("DrareLin.__mcFreeSubClass\0\0")]
-    [global::System.Runtime.InteropServices.ClassInterface((short) 0)]
+    [global::System.Runtime.InteropServices.ClassInterface(global::System.Runtime.InteropServices.ClassInterfaceType.None)]
     [global::System.Runtime.InteropServices.ComImport]
     public class mcFreeSubClassClass : global::DrareLin._mcFreeSubClass, global::DrareLin.mcFreeSubClass, global::DrareLin.__mcFreeSubClass_Event
     {
@@ -30,11 +30,11 @@ namespace DrareLin
         /// <summary>
         /// Getter half of the SubClassRunning property; it shares DispId 1745027073 with
         /// set_SubClassRunning, so both must keep the same id to stay one property. TypeLibFunc
-        /// 1024 is kept exactly as declared in the type library.
+        /// FNonBrowsable is kept exactly as declared in the type library.
         /// </summary>
         [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialName()]
-        [global::System.Runtime.InteropServices.TypeLibFunc(1024)]
+        [global::System.Runtime.InteropServices.TypeLibFunc(global::System.Runtime.InteropServices.TypeLibFuncFlags.FNonBrowsable)]
         [global::System.Runtime.InteropServices.DispId(1745027073)]
         public virtual extern bool get_SubClassRunning(
             [global::System.Runtime.InteropServices.In()] int hWnd);
@@ -46,7 +46,7 @@ namespace DrareLin
         /// </summary>
         [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialName()]
-        [global::System.Runtime.InteropServices.TypeLibFunc(1024)]
+        [global::System.Runtime.InteropServices.TypeLibFunc(global::System.Runtime.InteropServices.TypeLibFuncFlags.FNonBrowsable)]
         [global::System.Runtime.InteropServices.DispId(1745027073)]
         public virtual extern void set_SubClassRunning(
             [global::System.Runtime.InteropServices.In()] int hWnd,
