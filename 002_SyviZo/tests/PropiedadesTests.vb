@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Motor de propiedades (Module1.2.vb): lectura, escritura y rechazo por tipo de descriptor, con
+' Motor de propiedades (Module1.Propiedades.vb): lectura, escritura y rechazo por tipo de descriptor, con
 ' los descriptores que arman las clases del programa. mem y clsPBX son globales: estas pruebas
 ' no deben correr en paralelo con otras que los usen (misma colección).
 <Collection("mem")>
