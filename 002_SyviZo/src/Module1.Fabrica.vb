@@ -97,7 +97,7 @@ Partial Module Module1
         r.Add(clsPBX.clsPROG_DESVIOS + index)
         ' Solo estas centrales guardan el número de desvío en su propia tabla
         Select Case clsPBX.pbxID
-            Case 5, 7, 8, 9, 11
+            Case clsPBX.ID.TKX_ID, clsPBX.ID.SLX_824, clsPBX.ID.CIO_64, clsPBX.ID.CIO_PPT, clsPBX.ID.CIO_160
                 r.Add(clsPBX.clsNUM_DESVIO + index)
         End Select
         For i = 0 To 2

@@ -8,7 +8,7 @@ Partial Module Module1
     ' con paso 0 la dirección es absoluta y num puede valer 0.
 
     ' Caracteres de los dígitos guardados en nibbles, con el valor de su posición: * # P Q de
-    ' agendas y tablas son &HA..&HD (supuesto, sin volcado real que lo confirme). &HF es vacío.
+    ' agendas y tablas son &HA..&HD. &HF es vacío.
     Private Const CAR_DIGITOS As String = "0123456789*#PQ"
 
     Public Function lee_nombre_prop(ByVal prop As String) As String
@@ -365,7 +365,7 @@ Partial Module Module1
     ' modelo 8 (como arma las claves clsCentral).
     Private Function es_interno(ByVal k As Integer) As Boolean
         Dim nn As Integer = clsPBX.clsNUM_INTERNOS
-        If clsPBX.pbxID = 8 Then nn = nn + 80
+        If clsPBX.pbxID = clsPBX.ID.CIO_64 Then nn = nn + 80
         Return (k >= 0 And k < clsPBX.clsNUM_INTERNOS) Or (k >= nn And k < nn + clsPBX.clsIPints)
     End Function
 

@@ -4,29 +4,6 @@ Option Explicit On
 Module Module1
     ' Estado global del programador: la imagen de memoria de la central y lo que se sabe de ella.
 
-    Public Enum PBXs
-        ' Los valores son los de clsPBX.ID; varios nombres comparten un modelo.
-        KEOPS = 3
-        solexA = 5
-        IERRATEL = 8
-        BKAREX = 11
-        KEOPS_II = 7
-        BLACKHOLE_MS = 9
-        BKAREX_NM1 = 4
-        LITARA = 10
-        TELEPROEX = 4
-        TELCONAUT_500 = 9
-        Valor_Automan = 1
-        Panasonic_KXTDE = 5
-        Comunitel_9000 = 6
-        Telefonica_Addvantage = 7
-        Panasonic_KXTDA = 2
-        Panasonic_60_100 = 3
-        Siemens_HiCom_1xx = 9
-        Panasonic_2_0 = 4
-        Siemens_HiCom_3xx = 10
-    End Enum
-
     Public Enum ORIGEN_PROGRAMA
         OP_FABRICA
         OP_ARCHIVO

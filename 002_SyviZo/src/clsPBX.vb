@@ -8,9 +8,8 @@ Public Class clsPBX
     ''' </summary>
     Public Shared pbxID As Integer
     ''' <summary>
-    ''' The values start at 1 and follow declaration order. getFullName, getPBXindex, usbAllowed,
-    ''' ipAllowed and setPbxID use the bare numbers 1 to 11, so inserting or reordering members
-    ''' would make them disagree. 0 is not a member and falls into the generic defaults.
+    ''' The values start at 1 and follow declaration order; they are the model ids stored in
+    ''' pbxID. 0 is not a member and falls into the generic defaults.
     ''' </summary>
     Public Enum ID
         TEKNA_1296 = 1
@@ -321,29 +320,29 @@ Public Class clsPBX
         Dim pbxName As String = ""
         Select Case id
             ' PBX TEKNA con PPT
-            Case 1
+            Case clsPBX.ID.TEKNA_1296
                 pbxName = "Tekna 12.96"
             ' Central Selenia
-            Case 2
+            Case clsPBX.ID.SELENIA_824
                 pbxName = "Selenia 8.24"
             ' Central Aviu
-            Case 3
+            Case clsPBX.ID.AVIU_412
                 pbxName = "Aviu 4.12"
-            Case 4
+            Case clsPBX.ID.AVIU_208
                 pbxName = "Aviu 2.8"
-            Case 5
+            Case clsPBX.ID.TKX_ID
                 pbxName = "CIO 144"
-            Case 6
+            Case clsPBX.ID.TEKNA_1248
                 pbxName = "Tekna 12.48"
-            Case 7
+            Case clsPBX.ID.SLX_824
                 pbxName = "SLX 24"
-            Case 8
+            Case clsPBX.ID.CIO_64
                 pbxName = "CIO 64"
-            Case 9
+            Case clsPBX.ID.CIO_PPT
                 pbxName = "Passport CIO"
-            Case 10
+            Case clsPBX.ID.AVIU_PPT
                 pbxName = "Passport 12"
-            Case 11
+            Case clsPBX.ID.CIO_160
                 pbxName = "CIO 160"
             Case Else
                 pbxName = "Callavia_"
@@ -358,37 +357,37 @@ Public Class clsPBX
         ' Nothing argument raises NullReferenceException.
         Dim pbxIndex As Integer = -1
         If PBXname.Equals(s_tkn) Then
-            pbxIndex = 1
+            pbxIndex = ID.TEKNA_1296
         End If
         If PBXname.Equals(s_t48) Then
-            pbxIndex = 6
+            pbxIndex = ID.TEKNA_1248
         End If
         If PBXname.Equals(s_824) Then
-            pbxIndex = 2
+            pbxIndex = ID.SELENIA_824
         End If
         If PBXname.Equals(s_412) Then
-            pbxIndex = 3
+            pbxIndex = ID.AVIU_412
         End If
         If PBXname.Equals(s_208) Then
-            pbxIndex = 4
+            pbxIndex = ID.AVIU_208
         End If
         If PBXname.Equals(s_tkx) Then
-            pbxIndex = 5
+            pbxIndex = ID.TKX_ID
         End If
         If PBXname.Equals(s_slx) Then
-            pbxIndex = 7
+            pbxIndex = ID.SLX_824
         End If
         If PBXname.Equals(s_c64) Then
-            pbxIndex = 8
+            pbxIndex = ID.CIO_64
         End If
         If PBXname.Equals(s_cpp) Then
-            pbxIndex = 9
+            pbxIndex = ID.CIO_PPT
         End If
         If PBXname.Equals(s_app) Then
-            pbxIndex = 10
+            pbxIndex = ID.AVIU_PPT
         End If
         If PBXname.Equals(s_160) Then
-            pbxIndex = 11
+            pbxIndex = ID.CIO_160
         End If
 
         getPBXindex = pbxIndex
@@ -399,27 +398,27 @@ Public Class clsPBX
         ' USB is refused for ids 1, 2 and 6 and for unknown ids, and allowed for every other
         ' model.
         Select Case id
-            Case 1
+            Case clsPBX.ID.TEKNA_1296
                 Ret_usb = False
-            Case 2
+            Case clsPBX.ID.SELENIA_824
                 Ret_usb = False
-            Case 3
+            Case clsPBX.ID.AVIU_412
                 Ret_usb = True
-            Case 4
+            Case clsPBX.ID.AVIU_208
                 Ret_usb = True
-            Case 5
+            Case clsPBX.ID.TKX_ID
                 Ret_usb = True
-            Case 6
+            Case clsPBX.ID.TEKNA_1248
                 Ret_usb = False
-            Case 7
+            Case clsPBX.ID.SLX_824
                 Ret_usb = True
-            Case 8
+            Case clsPBX.ID.CIO_64
                 Ret_usb = True
-            Case 9
+            Case clsPBX.ID.CIO_PPT
                 Ret_usb = True
-            Case 10
+            Case clsPBX.ID.AVIU_PPT
                 Ret_usb = True
-            Case 11
+            Case clsPBX.ID.CIO_160
                 Ret_usb = True
             Case Else
                 Ret_usb = False
@@ -433,27 +432,27 @@ Public Class clsPBX
         If Not clsBehavior.s_enable.s_ip_functions Then Exit Function
         ' Only CIO 144 (5), SLX 24 (7) and CIO 64 (8) report IP support.
         Select Case id
-            Case 1
+            Case clsPBX.ID.TEKNA_1296
                 ret_ip = False
-            Case 2
+            Case clsPBX.ID.SELENIA_824
                 ret_ip = False
-            Case 3
+            Case clsPBX.ID.AVIU_412
                 ret_ip = False
-            Case 4
+            Case clsPBX.ID.AVIU_208
                 ret_ip = False
-            Case 5
+            Case clsPBX.ID.TKX_ID
                 ret_ip = True
-            Case 6
+            Case clsPBX.ID.TEKNA_1248
                 ret_ip = False
-            Case 7
+            Case clsPBX.ID.SLX_824
                 ret_ip = True
-            Case 8
+            Case clsPBX.ID.CIO_64
                 ret_ip = True
-            Case 9
+            Case clsPBX.ID.CIO_PPT
                 ret_ip = False
-            Case 10
+            Case clsPBX.ID.AVIU_PPT
                 ret_ip = False
-            Case 11
+            Case clsPBX.ID.CIO_160
                 ret_ip = False
             Case Else
                 ret_ip = False
@@ -479,7 +478,7 @@ Public Class clsPBX
         ' not touched by cases 1, 2, 4, 6 or the generic branch. So the resulting settings can
         ' depend on the order in which models were selected.
         Select Case pbxID
-            Case 1
+            Case ID.TEKNA_1296
                 ' Valores de la central TEKNA
                 clsCentralName = "Tekna 12.96"
                 clsPrimerInterno = 100
@@ -619,7 +618,7 @@ Public Class clsPBX
                 pbxOffsetPreatMode = 1758
                 isCIO = False
 
-            Case 6
+            Case ID.TEKNA_1248
 
                 ' Valores de la central TEKNA
                 clsCentralName = "Tekna 12.48"
@@ -748,7 +747,7 @@ Public Class clsPBX
                 pbxOffsetPreatMode = 1758
                 isCIO = False
 
-            Case 2
+            Case ID.SELENIA_824
                 ' Valores de la central Selenia
                 clsCentralName = "Selenia 8.24"
                 clsPrimerInterno = 100
@@ -877,7 +876,7 @@ Public Class clsPBX
                 pbxOffsetPreatMode = 1758
                 isCIO = False
 
-            Case 3
+            Case ID.AVIU_412
 
                 ' Valores de la central Aviu 4.12
                 clsCentralName = "Aviu 4.12"
@@ -1016,7 +1015,7 @@ Public Class clsPBX
                 pbxProgrammerVersion = "01.01.00"
                 pbxOffsetPreatMode = 1758
                 isCIO = False
-            Case 4
+            Case ID.AVIU_208
 
                 ' Valores de la central Aviu 2.8
                 clsCentralName = "Aviu 2.8"
@@ -1144,7 +1143,7 @@ Public Class clsPBX
                 pbxProgrammerVersion = "01.01.00"
                 pbxOffsetPreatMode = 1758
                 isCIO = False
-            Case 5
+            Case ID.TKX_ID
 
                 ' Valores de la central CIO
                 clsCentralName = "CIO 144"
@@ -1315,7 +1314,7 @@ Public Class clsPBX
                 pbxOffsetPreatMode = 1758
                 isCIO = True
 
-            Case 7
+            Case ID.SLX_824
                 ' Valores de la central SLX
                 clsCentralName = "SLX 24"
                 clsPrimerInterno = 100
@@ -1467,7 +1466,7 @@ Public Class clsPBX
                 ' isCIO stays False for SLX 24 even though its offsets match CIO 144.
                 isCIO = False
 
-            Case 8
+            Case ID.CIO_64
 
                 ' Valores de la central CIO
                 clsCentralName = "CIO 64"
@@ -1618,7 +1617,7 @@ Public Class clsPBX
                 pbxOffsetPreatMode = 1758
                 isCIO = True
 
-            Case 9
+            Case ID.CIO_PPT
 
                 ' Valores de la central Passport CIO
                 clsCentralName = "Passport CIO"
@@ -1768,7 +1767,7 @@ Public Class clsPBX
                 pbxOffsetPreatMode = 1758
                 isCIO = True
 
-            Case 10
+            Case ID.AVIU_PPT
 
                 ' Valores de la central Passport 12
                 clsCentralName = "Passport 12"
@@ -1902,7 +1901,7 @@ Public Class clsPBX
                 pbxOffsetPreatMode = 1758
                 isCIO = False
 
-            Case 11
+            Case ID.CIO_160
 
                 ' Valores de la central CIO 160
                 clsCentralName = "CIO 160"
@@ -2162,7 +2161,7 @@ Public Class clsPBX
                 clsFactoryValue5 = &H3FFF
                 clsFactoryValue6 = &H3FFF
 
-                clsFullName = getFullName(8)    ' CIO 64
+                clsFullName = s_c64
                 ' Flag para el manual de ayuda
                 clsMenuAIO = False
 

@@ -121,16 +121,16 @@ Friend Class clsT_RALL
 			' Gp and Gs of a row share one address, clsP_T_GRUPOS_RALL + i - 1, and differ only in
 			' the "0,7" and "8,15" fields. The model decides how many groups are offered: 9, 8, 4
 			' or 2.
-			If pbxID = PBXs.Valor_Automan Or pbxID = PBXs.Panasonic_KXTDE Or pbxID = PBXs.Comunitel_9000 Then
+			If pbxID = clsPBX.ID.TEKNA_1296 Or pbxID = clsPBX.ID.TKX_ID Or pbxID = clsPBX.ID.TEKNA_1248 Then
 				Gp(i) = "Preferido,L," & Str(clsP_T_GRUPOS_RALL + i - 1) & ",0,0,7,255,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
 				Gs(i) = "Secundario,L," & Str(clsP_T_GRUPOS_RALL + i - 1) & ",0,8,15,255,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
-			ElseIf pbxID = PBXs.Telefonica_Addvantage Or pbxID = PBXs.Panasonic_KXTDA Then 
+			ElseIf pbxID = clsPBX.ID.SLX_824 Or pbxID = clsPBX.ID.SELENIA_824 Then 
 				Gp(i) = "Preferido,L," & Str(clsP_T_GRUPOS_RALL + i - 1) & ",0,0,7,255,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8"
 				Gs(i) = "Secundario,L," & Str(clsP_T_GRUPOS_RALL + i - 1) & ",0,8,15,255,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8"
-			ElseIf pbxID = PBXs.Panasonic_60_100 Or pbxID = PBXs.Siemens_HiCom_1xx Then 
+			ElseIf pbxID = clsPBX.ID.AVIU_412 Or pbxID = clsPBX.ID.CIO_PPT Then 
 				Gp(i) = "Preferido,L," & Str(clsP_T_GRUPOS_RALL + i - 1) & ",0,0,7,255,No asignado,1,1,2,2,3,3,4,4"
 				Gs(i) = "Secundario,L," & Str(clsP_T_GRUPOS_RALL + i - 1) & ",0,8,15,255,No asignado,1,1,2,2,3,3,4,4"
-			ElseIf pbxID = PBXs.Panasonic_2_0 Or pbxID = PBXs.Siemens_HiCom_3xx Then 
+			ElseIf pbxID = clsPBX.ID.AVIU_208 Or pbxID = clsPBX.ID.AVIU_PPT Then 
 				Gp(i) = "Preferido,L," & Str(clsP_T_GRUPOS_RALL + i - 1) & ",0,0,7,255,No asignado,1,1,2,2"
 				Gs(i) = "Secundario,L," & Str(clsP_T_GRUPOS_RALL + i - 1) & ",0,8,15,255,No asignado,1,1,2,2"
 			Else

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 ''' <summary>
-''' Only Telefonica_Addvantage or isCIO get VoIP fields. Any other model gets just the unused
+''' Only SLX 24 (ID.SLX_824) or isCIO get VoIP fields. Any other model gets just the unused
 ''' element 0.
 ''' </summary>
 Friend Class clsVoIP
@@ -67,7 +67,7 @@ Friend Class clsVoIP
     End Function
 
     Private Sub Class_Initialize_Renamed()
-        If pbxID = PBXs.Telefonica_Addvantage Or isCIO Then
+        If pbxID = clsPBX.ID.SLX_824 Or isCIO Then
             ' p is sized once, at construction. MostrarPropiedades does not rebuild it, so a later
             ' pbxID change is not reflected.
             ReDim p(5)
@@ -76,7 +76,7 @@ Friend Class clsVoIP
         End If
 
 
-        If pbxID = PBXs.Telefonica_Addvantage Or isCIO Then
+        If pbxID = clsPBX.ID.SLX_824 Or isCIO Then
             ' IP, mask and gateway lie 3 units apart at offsets 0, 3 and 6. The password is at 9
             ' and the InterPBX digit at 11.
             p(1) = "Dirección IP,IPD," & Str(clsDATOS_VOIP) & ",0,12"

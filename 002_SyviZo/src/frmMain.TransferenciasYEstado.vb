@@ -94,24 +94,24 @@ Partial Friend Class frmMain
             jarName = "javaw -jar SyviZoUSB.jar"
             idPBX = "412"
 
-            ' PBX ids not listed here keep the KEOPS jar and the "412" suffix set above.
+            ' PBX ids not listed here keep the Aviu 4.12 jar and the "412" suffix set above.
             Select Case clsPBX.pbxID
-                Case PBXs.KEOPS
+                Case clsPBX.ID.AVIU_412
                     jarName = "javaw -jar SyviZoUSB.jar"
                     idPBX = "412"
-                Case PBXs.solexA, PBXs.IERRATEL, PBXs.BKAREX
+                Case clsPBX.ID.TKX_ID, clsPBX.ID.CIO_64, clsPBX.ID.CIO_160
                     jarName = "javaw -jar SyviZoUSB3.jar"
                     idPBX = "cio"
-                Case PBXs.KEOPS_II
+                Case clsPBX.ID.SLX_824
                     jarName = "javaw -jar SyviZoUSB4.jar"
                     idPBX = "slx"
-                Case PBXs.BLACKHOLE_MS
+                Case clsPBX.ID.CIO_PPT
                     jarName = "javaw -jar SyviZoUSB7.jar"
                     idPBX = "cpp"
-                Case PBXs.BKAREX_NM1
+                Case clsPBX.ID.AVIU_208
                     jarName = "javaw -jar SyviZoUSB6.jar"
                     idPBX = "208"
-                Case PBXs.LITARA
+                Case clsPBX.ID.AVIU_PPT
                     jarName = "javaw -jar SyviZoUSB8.jar"
                     idPBX = "app"
             End Select
@@ -201,9 +201,9 @@ Partial Friend Class frmMain
             texto = ""
             commNum = "pre"
             texto = "javaw -jar CallaviaMSG.jar"
-            ' Only TELEPROEX passes the aviu28 argument, and only TELEPROEX switches to the HID
+            ' Only Aviu 2.8 passes the aviu28 argument, and only Aviu 2.8 switches to the HID
             ' jar when openInfo found a HID device.
-            If clsPBX.getPbxID() = PBXs.TELEPROEX Then
+            If clsPBX.getPbxID() = clsPBX.ID.AVIU_208 Then
                 texto = "javaw -jar CallaviaMSG.jar aviu28"
                 If isHID Then
                     texto = "javaw -jar CallaviaMSGH.jar aviu28"
@@ -287,7 +287,7 @@ Partial Friend Class frmMain
             If Not cleanDataFile(True) Then Actualiza_estado() : Exit Sub
             invokeUSBModule(0) 'modo recepcion de datos
             Me.Show()
-            If clsPBX.getPbxID() = PBXs.TELEPROEX Then
+            If clsPBX.getPbxID() = clsPBX.ID.AVIU_208 Then
                 clsPBX.pbxSMFactoryReset = False
                 ' The license check runs before Abrir_archivo. It also sets isHID as a side effect
                 ' of openInfo.
@@ -548,7 +548,7 @@ Partial Friend Class frmMain
 
         ' Later checks overwrite earlier ones. The order of precedence is: not available, then
         ' VoiceMail, then not detected, then the normal or multi-company mode.
-        If clsPBX.getPbxID() = PBXs.TELEPROEX And Not clsPBX.pbxSMDeviceLicenseValid Then 'no se detectó el equipo cuando debe funcionar VoiceMail
+        If clsPBX.getPbxID() = clsPBX.ID.AVIU_208 And Not clsPBX.pbxSMDeviceLicenseValid Then 'no se detectó el equipo cuando debe funcionar VoiceMail
             sbStatusBar.Items(3).Text = "M.Preat: No detectado"
             sbStatusBar.Items(3).Image = ImageList2.Images(3)
             sbStatusBar.Items(3).ToolTipText = "No detectado, se realiza programación off-line"
@@ -560,7 +560,7 @@ Partial Friend Class frmMain
             sbStatusBar.Items(3).ToolTipText = "En modo VoiceMail la preatención se programa en ese equipo externo"
         End If
 
-        If clsPBX.getPbxID() = PBXs.LITARA Or clsPBX.getPbxID() = PBXs.TELCONAUT_500 Then
+        If clsPBX.getPbxID() = clsPBX.ID.AVIU_PPT Or clsPBX.getPbxID() = clsPBX.ID.CIO_PPT Then
             sbStatusBar.Items(3).Text = "M.Preat: No disponible"
             sbStatusBar.Items(3).Image = ImageList2.Images(3)
             sbStatusBar.Items(3).ToolTipText = "No disponible en este equipo"
@@ -644,15 +644,15 @@ Partial Friend Class frmMain
         clsPBX.clearSTOdata()
         clsPBX.clearSMdata()
         old_pbxid = clsPBX.getPbxID()
-        ' For TELEPROEX the id is switched to KEOPS only while the factory program loads, then set
+        ' For Aviu 2.8 the id is switched to Aviu 4.12 only while the factory program loads, then set
         ' back. Skipping the restore would leave the whole application treating the exchange as
-        ' KEOPS.
-        If old_pbxid = PBXs.TELEPROEX Then
-            clsPBX.setPbxID(PBXs.KEOPS)
+        ' Aviu 4.12.
+        If old_pbxid = clsPBX.ID.AVIU_208 Then
+            clsPBX.setPbxID(clsPBX.ID.AVIU_412)
         End If
         Module1.Programa_de_fabrica() '"flexibles"
-        If old_pbxid = PBXs.TELEPROEX Then
-            clsPBX.setPbxID(PBXs.TELEPROEX)
+        If old_pbxid = clsPBX.ID.AVIU_208 Then
+            clsPBX.setPbxID(clsPBX.ID.AVIU_208)
         End If
     End Function
     Public Shared Function changePBX() As Boolean
@@ -689,7 +689,7 @@ Partial Friend Class frmMain
         End If
         ' For these exchanges the mode passed in is ignored, and mode 2 with normal preattention
         ' is always forced.
-        If clsPBX.pbxID = PBXs.KEOPS Or clsPBX.pbxID = PBXs.LITARA Or clsPBX.pbxID = PBXs.TELEPROEX Then
+        If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_PPT Or clsPBX.pbxID = clsPBX.ID.AVIU_208 Then
             clsPBX.clsPreatVM = False
             clsPBX.clsPreatMode = 2
             Module1.ModoPreatencion = True
