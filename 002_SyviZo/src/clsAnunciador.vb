@@ -10,7 +10,7 @@ Friend Class clsAnunciador
     Public Nombre As String
 
     ''' <summary>
-    ''' Slots 1 to 3 are filled by crear_propidades, which must run before MostrarPropiedades or
+    ''' Slots 1 to 3 are filled by crear_propiedades, which must run before MostrarPropiedades or
     ''' editing.
     ''' </summary>
     Private p(3) As String      'el 0 no se utiliza
@@ -39,13 +39,13 @@ Friend Class clsAnunciador
         End Select
     End Function
 
-    Public Sub crear_propidades()
+    Public Sub crear_propiedades()
 
-        ' The first two entries share the third field, 22020, and differ only in the fields after
-        ' it. The D suffix makes Decimal literals, and Str adds a leading space.
-        p(1) = "Estado,L," & Str(22020D) & ",0,0,0,0,Detenido,1,En reproducción"
-        p(2) = "Detecta corte,L," & Str(22020D) & ",0,1,1,0,No detecta,1,Detecta"
-        p(3) = "Duración mensaje (seg.),DMP," & Str(22021D) & ",0,0,15"
+        ' The first two entries share the third field, CONFIG_ANUNCIADOR, and differ only in the
+        ' fields after it. Str adds a leading space.
+        p(1) = "Estado,L," & Str(CONFIG_ANUNCIADOR) & ",0,0,0,0,Detenido,1,En reproducción"
+        p(2) = "Detecta corte,L," & Str(CONFIG_ANUNCIADOR) & ",0,1,1,0,No detecta,1,Detecta"
+        p(3) = "Duración mensaje (seg.),DMP," & Str(DUR_MSJ_ANUNCIADOR) & ",0,0,15"
 
     End Sub
 
@@ -56,7 +56,7 @@ Friend Class clsAnunciador
         MostrarPropiedades = Nothing
         ListaProp.Cols = 2
         ' Rows follow the bound of p, so a new entry needs only a larger array and a line in
-        ' crear_propidades.
+        ' crear_propiedades.
         ListaProp.Rows = UBound(p) + 1
         With ListaProp
             .Col = 0

@@ -357,13 +357,13 @@ Friend Class clsCentral
         Lua_tablas.Add(nombre_int)
         Lua_tablas(nombre_int).Miclave = nombre_int
         Lua_tablas(nombre_int).Nombre = "Tabla de códigos de acceso"
-        Lua_tablas(nombre_int).crear_propidades(clsCODIGOS_LU_A_LU, 10)
+        Lua_tablas(nombre_int).crear_propiedades(clsCODIGOS_LU_A_LU, 10)
 
         nombre_int = "lutb 2"
         Lua_tablas.Add(nombre_int)
         Lua_tablas(nombre_int).Miclave = nombre_int
         Lua_tablas(nombre_int).Nombre = "Tabla de CID permitidos"
-        Lua_tablas(nombre_int).crear_propidades(clsCID_LU_A_LU, 10)
+        Lua_tablas(nombre_int).crear_propiedades(clsCID_LU_A_LU, 10)
 
 
         'grupos de LU
@@ -372,7 +372,7 @@ Friend Class clsCentral
             Grupos_de_lu.Add(nombre_int)
             Grupos_de_lu(nombre_int).Miclave = nombre_int
             Grupos_de_lu(nombre_int).Nombre = "Grupo " & Str(i + 1)
-            Grupos_de_lu(nombre_int).crear_propidades()
+            Grupos_de_lu(nombre_int).crear_propiedades()
         Next
 
 
@@ -384,7 +384,7 @@ Friend Class clsCentral
                 Grupos_de_at.Add(nombre_int)
                 Grupos_de_at(nombre_int).Miclave = nombre_int
                 Grupos_de_at(nombre_int).Nombre = "Grupo " & Str(i + 1)
-                Grupos_de_at(nombre_int).crear_propidades()
+                Grupos_de_at(nombre_int).crear_propiedades()
             Next
         End If
         'grupos de fpi
@@ -394,7 +394,7 @@ Friend Class clsCentral
                 Grupos_de_fpi.Add(nombre_int)
                 Grupos_de_fpi(nombre_int).Miclave = nombre_int
                 Grupos_de_fpi(nombre_int).Nombre = "Frente portero " & Str(i + 1)
-                Grupos_de_fpi(nombre_int).crear_propidades()
+                Grupos_de_fpi(nombre_int).crear_propiedades()
             Next
         End If
 
@@ -419,7 +419,7 @@ Friend Class clsCentral
                     Case 5
                         Grupos_de_puls(nombre_int).Nombre = "Placa Remotos 3"
                 End Select
-                Grupos_de_puls(nombre_int).crear_propidades()
+                Grupos_de_puls(nombre_int).crear_propiedades()
             Next
         End If
 
@@ -435,7 +435,7 @@ Friend Class clsCentral
                     Case 1
                         Grupos_de_puls(nombre_int).Nombre = "Placa Remotos"
                 End Select
-                Grupos_de_puls(nombre_int).crear_propidades()
+                Grupos_de_puls(nombre_int).crear_propiedades()
             Next
         End If
 
@@ -447,7 +447,7 @@ Friend Class clsCentral
             InternosVirtuales(nombre_int).Miclave = nombre_int
             ' Virtual extensions are numbered from 900, so i = 0 is named 900.
             InternosVirtuales(nombre_int).Nombre = "Interno virtual" & Str(i + 900)
-            InternosVirtuales(nombre_int).crear_propidades()
+            InternosVirtuales(nombre_int).crear_propiedades()
         Next
 
         For i = 0 To clsPBX.clsNUM_ANDROIDES - 1
@@ -457,7 +457,7 @@ Friend Class clsCentral
             ' Android numbers start at 100 + clsOFFSET_ANDROID. Skipped indices leave the same
             ' gaps in the numbers.
             InternosAndroides(nombre_int).Nombre = "Interno Android" & Str(i + 100 + clsOFFSET_ANDROID)
-            InternosAndroides(nombre_int).crear_propidades()
+            InternosAndroides(nombre_int).crear_propiedades()
             ' Changing i inside the loop skips indices for per 5 and 8: after i = 3 it becomes 7
             ' and Next moves to 8, so only 0-3, 8-11, 16-19 and so on are created, and the keys
             ' and numbers have gaps.
@@ -471,26 +471,26 @@ Friend Class clsCentral
         Tablas_de_numeracion.Add(nombre_int)
         Tablas_de_numeracion(nombre_int).Miclave = nombre_int
         Tablas_de_numeracion(nombre_int).Nombre = "Nacionales"
-        Tablas_de_numeracion(nombre_int).crear_propidades(clsP_T_NAC, 10)
+        Tablas_de_numeracion(nombre_int).crear_propiedades(clsP_T_NAC, 10)
 
         nombre_int = "tanu 1"
         Tablas_de_numeracion.Add(nombre_int)
         Tablas_de_numeracion(nombre_int).Miclave = nombre_int
         Tablas_de_numeracion(nombre_int).Nombre = "Internacionales"
-        Tablas_de_numeracion(nombre_int).crear_propidades(clsP_T_INTNAC, 10)
+        Tablas_de_numeracion(nombre_int).crear_propiedades(clsP_T_INTNAC, 10)
 
 
         nombre_int = "tanu 2"
         Tablas_de_numeracion.Add(nombre_int)
         Tablas_de_numeracion(nombre_int).Miclave = nombre_int
         Tablas_de_numeracion(nombre_int).Nombre = "Móviles"
-        Tablas_de_numeracion(nombre_int).crear_propidades(clsP_T_CELU, 10)
+        Tablas_de_numeracion(nombre_int).crear_propiedades(clsP_T_CELU, 10)
 
         nombre_int = "tanu 3"
         Tablas_de_numeracion.Add(nombre_int)
         Tablas_de_numeracion(nombre_int).Miclave = nombre_int
         Tablas_de_numeracion(nombre_int).Nombre = "No geográficos"
-        Tablas_de_numeracion(nombre_int).crear_propidades(clsP_T_NOGEO, 10)
+        Tablas_de_numeracion(nombre_int).crear_propiedades(clsP_T_NOGEO, 10)
 
 
         For i = 0 To 1
@@ -500,14 +500,14 @@ Friend Class clsCentral
             Tablas_de_perm_proh(nombre_int).Nombre = "Tabla de permitidos " & Str(1 + i)
             ' The permitted tables start 20 apart: i = 1 starts at clsP_T_PER1 + 20. The
             ' prohibited tables below use the same stride from clsP_T_PRO1.
-            Tablas_de_perm_proh(nombre_int).crear_propidades(clsP_T_PER1 + 20 * i, 10)
+            Tablas_de_perm_proh(nombre_int).crear_propiedades(clsP_T_PER1 + 20 * i, 10)
         Next
         For i = 0 To 1
             nombre_int = "tbpp" & Str(2 + i)
             Tablas_de_perm_proh.Add(nombre_int)
             Tablas_de_perm_proh(nombre_int).Miclave = nombre_int
             Tablas_de_perm_proh(nombre_int).Nombre = "Tabla de prohibidos " & Str(1 + i)
-            Tablas_de_perm_proh(nombre_int).crear_propidades(clsP_T_PRO1 + 20 * i, 10)
+            Tablas_de_perm_proh(nombre_int).crear_propiedades(clsP_T_PRO1 + 20 * i, 10)
         Next
 
         nombre_int = "tral 0"
@@ -533,7 +533,7 @@ Friend Class clsCentral
             Else
                 DISAs(nombre_int).Nombre = "Preatendedor " & Str(1 + i)
             End If
-            DISAs(nombre_int).crear_propidades()
+            DISAs(nombre_int).crear_propiedades()
 
             'mensajes disa para todos los tipos de conmutador analogico
             num_msj = 0
@@ -588,7 +588,7 @@ Friend Class clsCentral
                 Anunciador = New clsAnunciador
                 Anunciador.Miclave = nombre_int
                 Anunciador.Nombre = "Anunciador"
-                Anunciador.crear_propidades()
+                Anunciador.crear_propiedades()
             Next
         End If
 

@@ -6,7 +6,7 @@ Friend Class clsDISA
     Public Nombre As String
     Public Miclave_num As Short
 	''' <summary>
-	''' Size 27 fits the final branch of crear_propidades, which fills p(1) to p(27).
+	''' Size 27 fits the final branch of crear_propiedades, which fills p(1) to p(27).
 	''' </summary>
 	Private p(27) As String
 	Private mvarcolMsjs As colMsjs
@@ -66,7 +66,7 @@ Friend Class clsDISA
         Return Nothing
     End Function
 
-    Public Sub crear_propidades()
+    Public Sub crear_propiedades()
         ' ReDim without Preserve discards contents, so it runs before any row is assigned. Model 4
         ' keeps 7 rows, the other listed models 17, and every other model keeps the declared 27.
         If pbxID = 11 Or pbxID = 5 Or pbxID = 8 Or pbxID = 7 Or pbxID = 3 Or pbxID = 4 Then

@@ -43,32 +43,26 @@ Friend Class clsGrupoAt
     ''' returns Nothing.
     ''' </summary>
     Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short)
-Dim Res As Object
-        Res = Nothing
         Select Case accion
             Case Acciones_de_edicion.Iniciar_edicion
                 analiza_edicion_propiedad(valor, p(fila), Miclave_num, True)
             Case Acciones_de_edicion.Guardar_edicion
                 guarda_propiedad(valor, p(fila), Miclave_num)
         End Select
-editar_propiedad = RES
 End Function
     ''' <summary>
     ''' Same as editar_propiedad, except that starting an edit passes False.
     ''' </summary>
     Public Function _editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short)
-Dim Res As Object
-        Res = Nothing
         Select Case accion
             Case Acciones_de_edicion.Iniciar_edicion
                 analiza_edicion_propiedad(valor, p(fila), Miclave_num, False)
             Case Acciones_de_edicion.Guardar_edicion
                 guarda_propiedad(valor, p(fila), Miclave_num)
         End Select
-_editar_propiedad = RES
 End Function
 
-    Public Sub crear_propidades()
+    Public Sub crear_propiedades()
 
     End Sub
     Public Function calcular_propiedad(ByRef fila As Short) As String
@@ -79,8 +73,6 @@ End Function
     ''' Shows p as stored, while MostrarPropiedades rebuilds every entry first.
     ''' </summary>
     Public Function _MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
-        Dim Res As Object
-        Res = Nothing
         Dim i As Short
         With ListaProp
             .Cols = 2
@@ -97,7 +89,6 @@ End Function
                 .Col = 1 : .CellAlignment = 1 : .Text = calcula_valor_prop(p(i), Miclave_num)
             Next
         End With
-_MostrarPropiedades = RES
     End Function
     ' Define grupos atención: Personalidad
     ' Grupo interno

@@ -42,32 +42,26 @@ Friend Class clsGrupoFpi
     ''' fila indexes p directly and must stay within 0 to UBound(p). Always returns Nothing.
     ''' </summary>
     Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short)
-Dim Res As Object
-        Res = Nothing
         Select Case accion
             Case Acciones_de_edicion.Iniciar_edicion
                 analiza_edicion_propiedad(valor, p(fila), Miclave_num, True)
             Case Acciones_de_edicion.Guardar_edicion
                 guarda_propiedad(valor, p(fila), Miclave_num)
         End Select
-editar_propiedad = RES
 End Function
     ''' <summary>
     ''' Differs from editar_propiedad only by passing False when an edit starts.
     ''' </summary>
     Public Function _editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short)
-Dim Res As Object
-        Res = Nothing
         Select Case accion
             Case Acciones_de_edicion.Iniciar_edicion
                 analiza_edicion_propiedad(valor, p(fila), Miclave_num, False)
             Case Acciones_de_edicion.Guardar_edicion
                 guarda_propiedad(valor, p(fila), Miclave_num)
         End Select
-_editar_propiedad = RES
 End Function
 
-    Public Sub crear_propidades()
+    Public Sub crear_propiedades()
 
     End Sub
     Public Function calcular_propiedad(ByRef fila As Short) As String
@@ -78,8 +72,6 @@ End Function
     ''' Shows p as stored and does not rebuild it.
     ''' </summary>
     Public Function _MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
-        Dim Res As Object
-        Res = Nothing
         Dim i As Short
         With ListaProp
             .Cols = 2
@@ -95,7 +87,6 @@ End Function
                 .Col = 1 : .CellAlignment = 1 : .Text = calcula_valor_prop(p(i), Miclave_num)
             Next
         End With
-_MostrarPropiedades = RES
     End Function
     ' Define grupos acceso FPI: Personalidad
     ' Grupo interno

@@ -27,18 +27,15 @@ Friend Class clsGrupoLu
 	''' Starting an edit here always passes False.
 	''' </summary>
 	Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short)
-Dim Res As Object
-		Res = Nothing
 		Select Case accion
 			Case Acciones_de_edicion.Iniciar_edicion
 				analiza_edicion_propiedad(valor, p(fila), Miclave_num, False)
 			Case Acciones_de_edicion.Guardar_edicion
 				guarda_propiedad(valor, p(fila), Miclave_num)
 		End Select
-editar_propiedad = RES
 End Function
 	
-	Public Sub crear_propidades()
+	Public Sub crear_propiedades()
 		
 		' p(1) stays Nothing until this runs, so call it before MostrarPropiedades or
 		' editar_propiedad.

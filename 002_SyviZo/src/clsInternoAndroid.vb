@@ -30,7 +30,7 @@ Friend Class clsInternoAndroid
 		End Select
 	End Function
 	
-	Public Sub crear_propidades()
+	Public Sub crear_propiedades()
 		' p is filled only here, so call this before MostrarPropiedades or editar_propiedad. Slot
 		' 0 stays unused so that grid row j shows p(j).
 		p(1) = "Contraseña,D," & Str(clsPBX.clsPASSWORD_ANDROID + clsPBX.clsOFFSET_ANDROID) & ",1,4"

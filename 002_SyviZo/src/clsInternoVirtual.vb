@@ -30,7 +30,7 @@ Friend Class clsInternoVirtual
 		End Select
 	End Function
 	
-	Public Sub crear_propidades()
+	Public Sub crear_propiedades()
 		' p is filled only here, so call this before MostrarPropiedades or editar_propiedad. Slot
 		' 0 stays unused so that grid row j shows p(j) and fila indexes p directly.
 		p(1) = "Interno Real asociado,I_NA," & Str(clsPBX.clsVIRTUALES) & ",1,0,7,255"

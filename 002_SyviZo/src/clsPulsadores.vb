@@ -127,7 +127,7 @@ Friend Class clsPulsadores
         End Select
     End Function
     '*************************************************************************************
-    Public Sub crear_propidades()
+    Public Sub crear_propiedades()
     End Sub
 
     Public Function calcular_propiedad(ByRef fila As Short) As String

@@ -66,7 +66,7 @@ Friend Class clsReleConf
     ''' p holds no strings until this runs, so it must be called before the relay properties are
     ''' read.
     ''' </summary>
-    Public Sub crear_propidades()
+    Public Sub crear_propiedades()
         asigna_propiedades()
     End Sub
 
@@ -75,7 +75,7 @@ Friend Class clsReleConf
     End Function
 
     Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid)
-        crear_propidades()
+        crear_propiedades()
         Mostrar_tabla(ListaProp, p, Miclave_num)
     End Function
 

@@ -25,7 +25,7 @@ Friend Class clsReleFecha
     ''' <summary>
     ''' Delegates to asigna_propiedades, so both entry points fill p the same way.
     ''' </summary>
-    Public Sub crear_propidades()
+    Public Sub crear_propiedades()
         asigna_propiedades()
     End Sub
 

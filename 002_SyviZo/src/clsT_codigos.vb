@@ -65,7 +65,7 @@ Friend Class clsT_codigos
 	''' Call this before MostrarPropiedades or editing. n_filas must be 10 or less, or the write
 	''' goes out of bounds.
 	''' </summary>
-	Public Sub crear_propidades(ByRef mem_ini As Integer, ByRef n_filas As Short)
+	Public Sub crear_propiedades(ByRef mem_ini As Integer, ByRef n_filas As Short)
 		Dim i As Short
 
         For i = 1 To n_filas

@@ -5,7 +5,7 @@ Friend Class clsT_numeros
 	Public Miclave_num As Short
 	Public Nombre As String
 	''' <summary>
-	''' Rows 1 to 10 hold descriptors only after crear_propidades. Rows it did not fill stay Nothing
+	''' Rows 1 to 10 hold descriptors only after crear_propiedades. Rows it did not fill stay Nothing
 	''' but are still shown.
 	''' </summary>
 	Private p(10) As String
@@ -64,7 +64,7 @@ Friend Class clsT_numeros
 	''' <summary>
 	''' n_filas must not exceed 10. Each number takes two address units.
 	''' </summary>
-	Public Sub crear_propidades(ByRef mem_ini As Integer, ByRef n_filas As Short)
+	Public Sub crear_propiedades(ByRef mem_ini As Integer, ByRef n_filas As Short)
 		Dim i As Short
         For i = 1 To n_filas
             ' For example, mem_ini=100 puts number 0 at 100 and number 2 at 104.

@@ -11,7 +11,7 @@ Partial Friend Class frmMain
 	Public WithEvents Text1 As System.Windows.Forms.TextBox
 	
 	Public Sub updateTreeViewStatus(ByRef Index As Short)
-		Dim nodo As New TreeNode
+		Dim nodo As TreeNode
 		
         Dim n As TreeNode 'nodo recurrente (dependiendo del tipo de equipo,
 		

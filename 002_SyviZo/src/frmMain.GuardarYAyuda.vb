@@ -250,7 +250,7 @@ Partial Friend Class frmMain
         ' Failures from htmlhelp are caught here and shown in a message box instead of stopping
         ' the program.
         On Error Resume Next
-        nRet = htmlhelp(Me.Handle.ToInt32, My.Application.Info.DirectoryPath & "\SyviZoHelp_.chm>Main", 3, 1000)
+        nRet = htmlhelp(Me.Handle.ToInt32, My.Application.Info.DirectoryPath & "\SyviZoHelp_.chm>Main", HH_DISPLAY_SEARCH, 1000)
         If Err.Number Then
             MsgBox(Err.Description)
         End If

@@ -95,8 +95,6 @@ Partial Friend Class frmMain
     Public Function getSelectedNodeIndex() As String
         getSelectedNodeIndex = ""
         Dim clave As String
-        Dim indice As String
-        indice = ""
 
         If Clave_nodo_visible.Length > 5 Then
             clave = Clave_nodo_visible.Substring(5)
@@ -104,9 +102,7 @@ Partial Friend Class frmMain
             clave = "-1"
         End If
 
-        indice = clave
-
-        getSelectedNodeIndex = indice
+        getSelectedNodeIndex = clave
     End Function
 
     Public Function getSelectedNode() As String
@@ -136,7 +132,7 @@ Partial Friend Class frmMain
         res = MessageBox.Show("Confirmar esta operación para cargar" & vbCrLf & "la configuración de fábrica al interno " & clave2 & ".", "Programador Callavia", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning)
 
         If res = Windows.Forms.DialogResult.OK Then
-            indice = CType(NroDe, Short)
+            indice = NroDe
             ' cargaConfInterno takes the zero-based index, not the displayed extension number.
             cargaConfInterno(indice)
             updateInfoOnListView(Me.getSelectedNode)
@@ -493,8 +489,7 @@ Partial Friend Class frmMain
 
         ' Errors from the help call are left in Err and reported below rather than thrown.
         On Error Resume Next
-        Dim ActifHwnd As IntPtr = Me.Handle
-        res = htmlhelp(ActifHwnd.ToInt32, hfName, &H1&, 0&)
+        res = htmlhelp(Me.Handle.ToInt32, hfName, HH_DISPLAY_TOC, 0)
         If Err.Number <> 0 Then
             MsgBox(Err.Description)
         End If

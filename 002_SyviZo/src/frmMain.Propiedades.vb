@@ -74,7 +74,6 @@ Partial Friend Class frmMain
             Case "msje"
                 If columna = 0 Then Exit Sub
                 Dim myParentTag As String = getParentTag(Clave_nodo_visible)
-                Dim myNombre As String = Central.DISAs(myParentTag).colMsjs(Clave_nodo_visible).Nombre
                 Central.DISAs(myParentTag).colMsjs(Clave_nodo_visible).editar_propiedad(accion, valor, fila, columna)
             Case "anun"
                 If columna = 0 Then Exit Sub
@@ -213,7 +212,6 @@ Partial Friend Class frmMain
                     _lblTitle_0.Text = " " & Central.DISAs(st).Nombre
                 Case "msje"
                     Dim myParentTag As String = getParentTag(st)
-                    Dim myNombre As String = Central.DISAs(myParentTag).colMsjs(st).Nombre
                     _lblTitle_0.Text = " " & Central.DISAs(myParentTag).Nombre & ": " & Central.DISAs(myParentTag).colMsjs(st).Nombre
                     Central.DISAs(myParentTag).colMsjs(st).MostrarPropiedades(ListaPropiedades)
                 Case "anun"
@@ -352,9 +350,9 @@ Partial Friend Class frmMain
         End If
     End Sub
     Private Sub muestra_flexibles()
-        Dim test As clsInterno = New clsInterno
-        For Each test In Central.Internos
-        Next test
+        Dim interno As clsInterno
+        For Each interno In Central.Internos
+        Next interno
     End Sub
     Public Function validateSettings() As Boolean
         ' Each validator returns an empty string when it finds nothing, so an empty total means no

@@ -1,15 +1,10 @@
 Option Strict Off
 Option Explicit On
-Imports SyviZo.clsByte
-Imports SyviZo.clsLang
-Imports SyviZo.nxLib.logMsg
 Imports Microsoft.Win32
 Imports AxMSCommLib
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Variables de aray para mostrar en grilla"
-#End Region
     Public WithEvents mnucentralTAI As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnucentralEAI As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnucentralSep4 As System.Windows.Forms.ToolStripSeparator
@@ -120,11 +115,9 @@ Partial Friend Class frmMain
     Function getByteFromMem(ByVal pos_mem As Short) As Integer
         'conversor adaptado a arquitectura (1byte x pto)
         Dim valor As Byte
-        Dim canthex As Integer
 
         valor = mem(pos_mem)
-        canthex = valor
-        Return canthex
+        Return valor
     End Function
 
     ''' <summary>
@@ -172,7 +165,7 @@ Partial Friend Class frmMain
         Dim i, colbyrow As Integer
         Dim str, str2, lastline As String
         Dim reportstr As String = ""
-        Dim interno As New clsInterno
+        Dim interno As clsInterno
         str = ""
         i = 0
         colbyrow = 0
@@ -244,16 +237,14 @@ Partial Friend Class frmMain
     ''' stays inside the brackets.
     ''' </summary>
     Function getGroupInfo(ByVal show As Boolean) As String
-        Dim Grupo As New clsGrupoAt
+        Dim Grupo As clsGrupoAt
         Dim str, str2, lastline As String
         Dim reportstr As String = ""
         str = ""
         str2 = ""
         Dim i As Integer
         Dim colbyrow As Integer = 0
-        Dim contador As Integer = 1
         Dim cantFlexPerGroup As Integer = 1
-        Dim vgetPropiedad As Integer = 0
         Dim nameGrp, numStr As String
         Dim col_per_row As Integer = 4
         numStr = ""
@@ -283,7 +274,6 @@ Partial Friend Class frmMain
                 colbyrow = colbyrow + 1
                 str = str & vbNewLine
             End If
-            contador = contador + 1
         Next
 
         ' Overwrites the shared arrayBaseMax with the group count. After this call it no longer
@@ -305,11 +295,7 @@ Partial Friend Class frmMain
     ''' status. Nodes("cent") gives Nothing if no node has that key.
     ''' </summary>
     Public Sub Click_central()
-        Dim node_name As String
-        node_name = "cent"
-
-
-        tvtreeview_NodeClick(Me.tvTreeView, New System.Windows.Forms.TreeNodeMouseClickEventArgs(Me.tvTreeView.Nodes(node_name), MouseButtons.None, 0, 0, 0))
+        tvtreeview_NodeClick(Me.tvTreeView, New System.Windows.Forms.TreeNodeMouseClickEventArgs(Me.tvTreeView.Nodes("cent"), MouseButtons.None, 0, 0, 0))
         muestra_flexibles()
         Actualiza_estado()
 
@@ -521,13 +507,10 @@ Partial Friend Class frmMain
     ''' The selection handler is called with Nothing for sender and args, so it must not use them.
     ''' </summary>
     Public Sub activatePBXSelection()
-        Dim obj As Object = Nothing
-        Dim args As System.EventArgs = Nothing
-
         showFrameNoDatos("cent")
         fraNoDatos.Visible = True
 
-        Me.SeleccionarLaCentralInteligenteToolStripMenuItem_Click(obj, args)
+        Me.SeleccionarLaCentralInteligenteToolStripMenuItem_Click(Nothing, Nothing)
     End Sub
 
     ''' <summary>

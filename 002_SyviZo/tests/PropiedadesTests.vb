@@ -194,7 +194,7 @@ Public Class PropiedadesTests
     <Fact>
     Public Sub Digitos_D_de_tabla_admiten_comodin_y_rechazan_letras()
         Dim t As New clsT_numeros
-        t.crear_propidades(clsPBX.clsP_T_PER1, 10)
+        t.crear_propiedades(clsPBX.clsP_T_PER1, 10)
         t.editar_propiedad(Acciones_de_edicion.Iniciar_edicion, vbNullChar, 2)
         Assert.True(edicion_prop.Admite_asterisco)
         Assert.Equal(8, edicion_prop.Long_maxima)
@@ -218,7 +218,7 @@ Public Class PropiedadesTests
         Assert.Equal(RESULTADOS_EDICION.CLAVE_6_DIGITOS, edicion_prop.Resultado)
 
         Dim t As New clsT_codigos
-        t.crear_propidades(clsPBX.clsCODIGOS_LU_A_LU, 10)
+        t.crear_propiedades(clsPBX.clsCODIGOS_LU_A_LU, 10)
         t.editar_propiedad(Acciones_de_edicion.Guardar_edicion, "123", 1)
         Assert.Equal(RESULTADOS_EDICION.MINIMO_4_DIGITOS, edicion_prop.Resultado)
         t.editar_propiedad(Acciones_de_edicion.Guardar_edicion, "1234", 1)
