@@ -170,8 +170,6 @@ Falla_recepcion:
 
         On Error GoTo Falla_recepcion
 
-        num_paginas = 10
-
         Traer_entradas_salidas = True
 
         If Abrir_puerto() Then
@@ -644,9 +642,7 @@ Falla_envio:
     End Sub
 
     Private Sub updateInfoOnProgress(ByVal action As String, ByVal perc As Integer)
-        Dim notice As String = ""
-        notice = action & " (" & perc.ToString & "%) "
-        frmMain.updateInfoOnTxPanel(notice)
+        frmMain.updateInfoOnTxPanel(action & " (" & perc.ToString & "%) ")
     End Sub
 
     ''' <summary>
@@ -657,7 +653,6 @@ Falla_envio:
         Dim aux As String
         Dim perc As Integer = 0
 
-        id_pbx = 0
         id_pbx = clsPBX.getPbxID()
         Enviar_programa_a_central = True
 
@@ -678,8 +673,6 @@ Falla_envio:
             End If
 
         Next i
-
-        qty_p = 5
 
         If id_pbx = 1 Then
             qty_p = 5
@@ -981,7 +974,6 @@ Falla_envio:
 
         showTestResult = True
 
-        dev_name = "COM"
 
         dev_name = "COM" & MSComm1.CommPort.ToString
 
@@ -1016,7 +1008,7 @@ Falla_envio:
     Public Function testLBOnSerialPort(ByVal port_num As Integer) As Boolean
 
         Dim buffin, buffout As String
-        Dim cont_bytes_ok As Integer
+        Dim byte_LRC As Integer
         Dim cont_bytes_err As Integer = 0
         Dim hits As Integer = 0
         Dim aux As String
@@ -1036,7 +1028,7 @@ Falla_envio:
         porc = 0
 
         aux = "AT"
-        cont_bytes_ok = 0
+        byte_LRC = 0
         arranca_timer(1200)
 
         For i = 1 To (Len(aux))
@@ -1046,9 +1038,9 @@ Falla_envio:
             buffout = Mid(aux, i, 1)
 
             If i > 2 Then
-                cont_bytes_ok = cont_bytes_ok + Asc(buffout)
-                If cont_bytes_ok > 255 Then
-                    cont_bytes_ok = cont_bytes_ok - 256
+                byte_LRC = byte_LRC + Asc(buffout)
+                If byte_LRC > 255 Then
+                    byte_LRC = byte_LRC - 256
                 End If
             End If
 
@@ -1351,7 +1343,7 @@ Error_envio_fyh:
         Next i_
 
         ' The checksum is sent as one raw character whose code is the sum modulo 256.
-        buffout = Chr(CInt(byte_LRC.ToString))
+        buffout = Chr(byte_LRC)
 
         MSComm1.Output = buffout
         arranca_timer(1200)

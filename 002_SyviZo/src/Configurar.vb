@@ -200,7 +200,7 @@ Friend Class Configurar
                       MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Else
                 Dim i As Integer
-                i = CInt(getSerialPortSelected())
+                i = getSerialPortSelected()
                 Dim strPort As String = "COM" & i.ToString()
                 frmMain.saveAndChangePBX(clsPBX.tryPbxID)
             End If

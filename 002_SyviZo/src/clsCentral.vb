@@ -23,7 +23,7 @@ Friend Class clsCentral
     Private mvarTablas_de_numeracion As colTablas_de_numeracion
     Private mvarTabla_de_rall As clsT_RALL
     Private mvarDISAs As colDISAs
-    Private mvarAgendasIdividuales As colAgendasIndividuales
+    Private mvarAgendasIndividuales As colAgendasIndividuales
     Private mvarAgendaGeneral As clsAgendaGeneral
     Private mvarReleConf As clsReleConf
     Private mvarReleFecha As clsReleFecha
@@ -62,12 +62,12 @@ Friend Class clsCentral
             InternosAndroides = mvarInternosAndroides
         End Get
     End Property
-    Public ReadOnly Property AgendasIdividuales() As colAgendasIndividuales
+    Public ReadOnly Property AgendasIndividuales() As colAgendasIndividuales
         Get
-            If mvarAgendasIdividuales Is Nothing Then
-                mvarAgendasIdividuales = New colAgendasIndividuales
+            If mvarAgendasIndividuales Is Nothing Then
+                mvarAgendasIndividuales = New colAgendasIndividuales
             End If
-            AgendasIdividuales = mvarAgendasIdividuales
+            AgendasIndividuales = mvarAgendasIndividuales
         End Get
     End Property
     Public ReadOnly Property DISAs() As colDISAs
@@ -283,7 +283,7 @@ Friend Class clsCentral
         Dim i As Short, j As Short
         Dim nombre_int As String, nombre_msj As String, num_msj As Short, nn As Short
         Dim numPA As Short = clsNUM_PA
-        Dim templ As Short = clsPreatMode
+        Dim modoPreat As Short = clsPreatMode
         Dim per As Short = 0
         Dim coli As Short = 0
         ' per is read once, and the model tests below use it. Some blocks call getPbxID() again
@@ -500,14 +500,14 @@ Friend Class clsCentral
             Tablas_de_perm_proh(nombre_int).Nombre = "Tabla de permitidos " & Str(1 + i)
             ' The permitted tables start 20 apart: i = 1 starts at clsP_T_PER1 + 20. The
             ' prohibited tables below use the same stride from clsP_T_PRO1.
-            Tablas_de_perm_proh(nombre_int).crear_propiedades(clsP_T_PER1 + 20 * i, 10)
+            Tablas_de_perm_proh(nombre_int).crear_propiedades(clsP_T_PER1 + clsLON_TAB_PP * i, 10)
         Next
         For i = 0 To 1
             nombre_int = "tbpp" & Str(2 + i)
             Tablas_de_perm_proh.Add(nombre_int)
             Tablas_de_perm_proh(nombre_int).Miclave = nombre_int
             Tablas_de_perm_proh(nombre_int).Nombre = "Tabla de prohibidos " & Str(1 + i)
-            Tablas_de_perm_proh(nombre_int).crear_propiedades(clsP_T_PRO1 + 20 * i, 10)
+            Tablas_de_perm_proh(nombre_int).crear_propiedades(clsP_T_PRO1 + clsLON_TAB_PP * i, 10)
         Next
 
         nombre_int = "tral 0"
@@ -521,10 +521,10 @@ Friend Class clsCentral
             DISAs(nombre_int).Miclave = nombre_int
             ' Miclave_num counts from 1, while the key suffix counts from 0.
             DISAs(nombre_int).Miclave_num = i + 1
-            ' With templ = 2, models other than per 3 and 4 add the preattendant count to the
+            ' With modoPreat = 2, models other than per 3 and 4 add the preattendant count to the
             ' name. With clsNUM_PA = 4 the first one reads "Preatendedor 1-4". Trim removes the
             ' space that Str adds.
-            If templ = 2 Then 'el tema de los preatendedores reales en modo multiempresa
+            If modoPreat = 2 Then 'el tema de los preatendedores reales en modo multiempresa
                 If per = 3 Or per = 4 Then
                     DISAs(nombre_int).Nombre = "Preatendedor " & Str(1 + i)
                 Else
@@ -788,7 +788,7 @@ Friend Class clsCentral
         mvarTablas_de_perm_proh = Nothing
         mvarTablas_de_numeracion = Nothing
         mvarAgendaGeneral = Nothing
-        mvarAgendasIdividuales = Nothing
+        mvarAgendasIndividuales = Nothing
         mvarDISAs = Nothing
         mvarTabla_de_rall = Nothing
         mvarLualus = Nothing

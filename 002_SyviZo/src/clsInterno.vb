@@ -18,7 +18,7 @@ Friend Class clsInterno
             Return mvarMiclave
         End Get
         Set(ByVal Value As String)
-            Dim tmpid, tmpNumNexos As Short
+            Dim tmpid As Short
             mvarMiclave = Value
             ' The text after the first four characters must be numeric. It is converted to a
             ' number and 1 is added, so a suffix of 7 gives Miclave_num 8. Every range and table
@@ -61,7 +61,7 @@ Friend Class clsInterno
     Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short, Optional ByRef tabprop As Short = 0) As Object
         Dim prop As String
         Dim mymax As Short
-        Dim miContenedor, MyVar As Object
+        Dim miContenedor As Object
 
         editar_propiedad = Nothing
         ' tabprop is ByRef, so the caller's variable comes back one higher. The values 0, 1 and 2
@@ -82,7 +82,7 @@ Friend Class clsInterno
     Public Function calcular_propiedad(ByRef fila As Short, Optional ByRef tabprop As Short = 0) As String
         Dim prop As String
         Dim mymax As Short
-        Dim miContenedor, MyVar As Object
+        Dim miContenedor As Object
 
         ' Unlike editar_propiedad and MostrarPropiedades, this method does not increment tabprop,
         ' so here it is taken as 1-based: 1 is p, 2 is e, 3 is s.
@@ -128,16 +128,16 @@ Friend Class clsInterno
     End Function
 
     Public Function MostrarPropiedades(ByRef ListaProp As AxMSFlexGridLib.AxMSFlexGrid, Optional ByRef tabprop As Short = 0) As Object
-        Dim mylist(), prop As String
-        Dim j, k As Short
+        Dim prop As String
+        Dim j As Short
         Dim mymax As Short
-        Dim i As Object
+        Dim miContenedor As Object
 
         MostrarPropiedades = ""
         ' tabprop is ByRef, so the caller's variable is incremented as well.
         tabprop = tabprop + 1
         mymax = getMaxVect(tabprop)
-        i = Choose(tabprop, p, e, s)
+        miContenedor = Choose(tabprop, p, e, s)
         If pbxID = 7 Or _
            pbxID = 11 Or _
            pbxID = 5 Or _
@@ -146,11 +146,9 @@ Friend Class clsInterno
 
             ' The reference test holds only when Choose returned the e array itself. The grid is
             ' left untouched when the method returns here.
-            If (i.Equals(e)) Then
-                Dim myfrmMain As frmMain
-                myfrmMain = frmMain
-                myfrmMain.showFrameNoDatos("enll")
-                myfrmMain.fraNoDatos.Visible = True
+            If (miContenedor.Equals(e)) Then
+                frmMain.showFrameNoDatos("enll")
+                frmMain.fraNoDatos.Visible = True
                 Exit Function
             End If
         End If
@@ -181,14 +179,14 @@ Friend Class clsInterno
                 ' Unfilled slots are Nothing, which compares equal to "" here, so the display
                 ' stops at the first gap. An IA extension on model 11 therefore shows only its
                 ' base and flexible numbers, because p(3) onward stays empty.
-                If i(j) = "" Then
+                If miContenedor(j) = "" Then
                     Exit For 'Que no muestre trash en los casos (muy pocos y excepcionales) en que el
                     'arreglo sea mas compo de lo necesario.
                 End If
                 ' Only IP extensions are checked for INH entries. Those are greyed and flagged not
                 ' editable, and the flag sets the colour of the value column below.
                 If mvarIsIP Then
-                    Dim myinfo As String = CStr(i(j))
+                    Dim myinfo As String = CStr(miContenedor(j))
                     If myinfo.Contains("INH") Then
                         myCanEdit = False
                         .CellForeColor = ColorTranslator.FromOle(RGB(192, 192, 192))
@@ -197,10 +195,10 @@ Friend Class clsInterno
                         .CellForeColor = ColorTranslator.FromOle(RGB(0, 0, 0))
                     End If
                 End If
-                .Text = lee_nombre_prop(i(j))
+                .Text = lee_nombre_prop(miContenedor(j))
                 .Col = 1
                 .CellAlignment = 1
-                .Text = calcula_valor_prop(CStr(i(j)), Miclave_num)
+                .Text = calcula_valor_prop(CStr(miContenedor(j)), Miclave_num)
                 If myCanEdit Then
                     .CellForeColor = ColorTranslator.FromOle(RGB(0, 0, 0))
                 Else
@@ -320,8 +318,8 @@ Friend Class clsInterno
         Dim offset_ppal As Short
         Dim offset_LG_por_grupos As Short = 0
         Dim offset_LG_x_renglones As Short = 0
-        Dim offset_poriente_por_renglon As Short
-        Dim tmpNumNexos, num_entradas_dir, offset_poriente_por_grupos As Short
+        Dim offset_portero_por_renglon As Short
+        Dim num_entradas_dir, offset_portero_por_grupos As Short
         Dim pabx_n As Short
         Dim mydato As Short
         Dim reg As Short
@@ -395,7 +393,6 @@ Friend Class clsInterno
                     ReDim p(2)
                 End If
             End If
-            tmpNumNexos = p.Length
             '-----------------
             'Rellenar Propiedades Principales
             '-----------------
@@ -748,9 +745,9 @@ Friend Class clsInterno
                 e(i + offset_LG_x_renglones) = "Suenan en diurno portero" & Str(i + 1) & ",L,0,4," & _
                                                Str(1 - i) & "," & Str(1 - i) & ",0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
             Next i
-            offset_poriente_por_renglon = offset_LG_x_renglones + 2
+            offset_portero_por_renglon = offset_LG_x_renglones + 2
             For i = 0 To 1
-                e(i + offset_poriente_por_renglon) = "Suenan en nocturno portero" & Str(i + 1) & ",L,1,4," & _
+                e(i + offset_portero_por_renglon) = "Suenan en nocturno portero" & Str(i + 1) & ",L,1,4," & _
                                                      Str(1 - i) & "," & Str(1 - i) & ",0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
             Next i
             If pabx_n = 11 _
@@ -788,16 +785,16 @@ Friend Class clsInterno
             cant_num_desvio = clsNUM_LU - 1
             If pabx_n = 4 Then
                 offset_LG_x_renglones = cant_num_desvio + 2
-                offset_poriente_por_renglon = (cant_num_desvio + 1) * 2 + 1
-                offset_poriente_por_grupos = offset_poriente_por_renglon + 1
+                offset_portero_por_renglon = (cant_num_desvio + 1) * 2 + 1
+                offset_portero_por_grupos = offset_portero_por_renglon + 1
                 offset_ppal = 5
                 num_entradas_dir = 3
                 offset_LG_por_grupos = 0
             Else
                 offset_LG_x_renglones = cant_num_desvio + 2
                 offset_ppal = offset_LG_x_renglones
-                offset_poriente_por_renglon = (cant_num_desvio + 1) * 2 + 1
-                offset_poriente_por_grupos = offset_poriente_por_renglon + 2
+                offset_portero_por_renglon = (cant_num_desvio + 1) * 2 + 1
+                offset_portero_por_grupos = offset_portero_por_renglon + 2
                 num_entradas_dir = cant_num_desvio
                 offset_LG_por_grupos = 1
             End If
@@ -817,20 +814,20 @@ Friend Class clsInterno
             'R E N G L O N    U N I C O
             For i = 0 To offset_LG_por_grupos
                 If pabx_n = 4 Then
-                    e(i + offset_poriente_por_renglon) = "Suenan en diurno portero,L,0,4," & _
+                    e(i + offset_portero_por_renglon) = "Suenan en diurno portero,L,0,4," & _
                                                Str(1 - i) & "," & Str(1 - i) & ",0,No,1,Si"
                 Else
-                    e(i + offset_poriente_por_renglon) = "Suenan en diurno portero" & _
+                    e(i + offset_portero_por_renglon) = "Suenan en diurno portero" & _
                                                Str(i + 1) & ",L,0,4," & _
                                                Str(1 - i) & "," & Str(1 - i) & ",0,No,1,Si"
                 End If
             Next i
             For i = 0 To offset_LG_por_grupos
                 If pabx_n = 4 Then
-                    e(i + offset_poriente_por_grupos) = "Suenan en nocturno portero,L,1,4," & _
+                    e(i + offset_portero_por_grupos) = "Suenan en nocturno portero,L,1,4," & _
                                                  Str(1 - i) & "," & Str(1 - i) & ",0,No,1,Si"
                 Else
-                    e(i + offset_poriente_por_grupos) = "Suenan en nocturno portero" & _
+                    e(i + offset_portero_por_grupos) = "Suenan en nocturno portero" & _
                                                  Str(i + 1) & ",L,1,4," & _
                                                  Str(1 - i) & "," & Str(1 - i) & ",0,No,1,Si"
                 End If
