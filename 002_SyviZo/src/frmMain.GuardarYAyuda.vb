@@ -14,7 +14,6 @@ Partial Friend Class frmMain
     Public Sub Guardar_archivo(ByVal dialog As Boolean)
 
         Dim filepath As String
-        Dim tmp As String = ""
         Dim realDataString As String = ""
 
         Dim diag As New SaveFileDialog
@@ -24,7 +23,6 @@ Partial Friend Class frmMain
         Dim tryagain As Boolean
         Dim resfilebin As String
         Dim pos As Integer
-        Dim filenum As Short
         Dim j, i, count As Integer
         Dim newText As String
 
@@ -58,7 +56,6 @@ Partial Friend Class frmMain
             ' plus the default extension.
             If VB.Mid(filepath, Len(filepath) - 3, 1) <> "." Then filepath = filepath & clsPBX.clsFileExtension
 
-            filenum = FreeFile
 
             tryagain = False
             ' Both branches set tryagain, so the file is always rewritten. An existing file is
@@ -175,16 +172,14 @@ Partial Friend Class frmMain
                         ' A map drops the last 192 characters. Data shorter than that throws. The
                         ' flag is cleared so the next save is a full one. Models outside these
                         ' branches never clear it.
-                        tmp = VB.Mid(realDataString, 1, realDataString.Length - 192)
-                        archivo.Write(tmp)
+                        archivo.Write(VB.Mid(realDataString, 1, realDataString.Length - 192))
                     Else
                         archivo.Write(realDataString)
                     End If
                 ElseIf clsPBX.pbxID = 9 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Then
                     If saveAsMap Then
                         saveAsMap = False
-                        tmp = VB.Mid(realDataString, 1, realDataString.Length - 192)
-                        archivo.Write(tmp)
+                        archivo.Write(VB.Mid(realDataString, 1, realDataString.Length - 192))
                     Else
                         archivo.Write(realDataString)
                     End If
@@ -209,7 +204,7 @@ Partial Friend Class frmMain
             ' A write that fails after the file was created still releases it.
             If archivo IsNot Nothing Then archivo.Close()
             Me.Enabled = True
-            clsBehavior.caught(1, 1, ex, 4)
+            clsBehavior.caught(ErrClasses.Local, ErrCodes.DEFAULT, ex, 4)
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
     End Sub

@@ -42,10 +42,10 @@ Partial Friend Class frmMain
          ' X is relative to the splitter, so its Left is added to get a form coordinate. The
          ' result is kept at least 500 twips from each form edge.
          fTempX = X + VB6.PixelsToTwipsX(imgSplitter.Left) 'get the location of the splitter
-         If fTempX < 500 Then 'dont let it get to small
-            picSplitter.Left = VB6.TwipsToPixelsX(500)
-         ElseIf fTempX > VB6.PixelsToTwipsX(Width) - 500 Then 'dont let it get to large
-            picSplitter.Left = VB6.TwipsToPixelsX(VB6.PixelsToTwipsX(Width) - 500)
+         If fTempX < sglSplitLimit Then 'dont let it get to small
+            picSplitter.Left = VB6.TwipsToPixelsX(sglSplitLimit)
+         ElseIf fTempX > VB6.PixelsToTwipsX(Width) - sglSplitLimit Then 'dont let it get to large
+            picSplitter.Left = VB6.TwipsToPixelsX(VB6.PixelsToTwipsX(Width) - sglSplitLimit)
          Else
             picSplitter.Left = VB6.TwipsToPixelsX((fTempX))
          End If
@@ -139,8 +139,6 @@ Partial Friend Class frmMain
 
 
     Public Sub activatePortSelection(ByVal allowTest As Boolean)
-        Dim eventRecipient As Object = Nothing
-        Dim eventArgs As EventArgs = Nothing
         puertoComunicacion_Click()
         allowPortTest = allowTest
     End Sub
@@ -181,14 +179,14 @@ Partial Friend Class frmMain
         Enviar_entradas_salidas()
     End Sub
 
-    Public Sub setPretByDefault()
+    Public Sub setPreatByDefault()
         ModoPreatencion = True
         PreatByVoiceMail = False
     End Sub
     Public Sub mnuFileOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileOpen.Click
         ' Defaults are set before the file is read, so a rejected file leaves the state these
         ' calls set up.
-        setPretByDefault()
+        setPreatByDefault()
         Programa_de_fabrica()
         Abrir_archivo(0, True)
         Actualiza_estado()

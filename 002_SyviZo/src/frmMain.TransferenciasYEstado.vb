@@ -29,10 +29,7 @@ Partial Friend Class frmMain
 	End Sub
 	
 	Private Sub updateUSBInfoOnProgress(ByVal action As String, ByVal mode As String)
-        Dim sProgressInfo As String = ""
-		
-		sProgressInfo = action & " (" & mode & ") "
-		updateInfoOnTxPanel(sProgressInfo)
+		updateInfoOnTxPanel(action & " (" & mode & ") ")
 	End Sub
     Public Function openWithStartInfo(ByVal cmd As String, ByVal cmdParams As String, ByVal pwd As String) As Boolean
         Try
@@ -70,27 +67,27 @@ Partial Friend Class frmMain
         Try
             invokePlugin = False
             Dim texto As String
-            Dim dummy2 As Short
+            Dim constWinStyle As Short
             Dim milisegundos As Integer = 30000 '30 segundos
-            Dim dummy As Boolean = True
-            dummy2 = 1
+            Dim constWaitStyle As Boolean = True
+            constWinStyle = 1
 
             texto = ".\\plugins\\testlibusb-win.exe"
-            Shell(texto, CType(dummy2, AppWinStyle), dummy, milisegundos)
+            Shell(texto, CType(constWinStyle, AppWinStyle), constWaitStyle, milisegundos)
         Catch ex As Exception
-            clsBehavior.caught(1, 1, ex, 1)
+            clsBehavior.caught(ErrClasses.Local, ErrCodes.DEFAULT, ex, 1)
         End Try
     End Function
     Public Function invokeUSBModule(ByVal operation As Integer) As Boolean
         Try
             invokeUSBModule = False
             Dim idPBX, jarName As String
-            Dim dummy3 As Integer
-            Dim dummy2 As Short
+            Dim idProceso As Integer
+            Dim constWinStyle As Short
             Dim milisegundos As Integer = 30000 '30 segundos
-            Dim dummy As Boolean = True
-            dummy2 = 1
-            dummy3 = 0
+            Dim constWaitStyle As Boolean = True
+            constWinStyle = 1
+            idProceso = 0
             jarName = "javaw -jar SyviZoUSB.jar"
             idPBX = "412"
 
@@ -147,15 +144,15 @@ Partial Friend Class frmMain
             ' The jars are started by relative name, so the working directory must be the
             ' application folder.
             System.Environment.CurrentDirectory = clsBehavior.appPath
-            dummy3 = Shell(jarName, CType(dummy2, AppWinStyle), dummy, milisegundos)
+            idProceso = Shell(jarName, CType(constWinStyle, AppWinStyle), constWaitStyle, milisegundos)
             ' The send is marked as successful once the jar has ended within the time-out (Shell
             ' then returns 0, and the process id when the time ran out). The Catch below marks it
             ' as failed.
             If operation = 1 Then
-                Module1.Estado.Central = (dummy3 = 0) 'success writing to the PBX
+                Module1.Estado.Central = (idProceso = 0) 'success writing to the PBX
             End If
         Catch ex As Exception
-            clsBehavior.caught(1, 1, ex, 1)
+            clsBehavior.caught(ErrClasses.Local, ErrCodes.DEFAULT, ex, 1)
             Module1.Estado.Central = False 'failure writing to the PBX
         End Try
     End Function
@@ -192,14 +189,13 @@ Partial Friend Class frmMain
     Public Function invokeUSBP(ByVal c As Short, ByVal p As Short, ByVal m As Short) As Boolean
         Try
             invokeUSBP = False
-            Dim commNum, texto As String
-            Dim dummy2 As Short
+            Dim texto As String
+            Dim constWinStyle As Short
             Dim milisegundos As Integer = 30000 '30 segundos
-            Dim dummy As Boolean = True
-            dummy2 = 1
+            Dim constWaitStyle As Boolean = True
+            constWinStyle = 1
 
             texto = ""
-            commNum = "pre"
             texto = "javaw -jar CallaviaMSG.jar"
             ' Only Aviu 2.8 passes the aviu28 argument, and only Aviu 2.8 switches to the HID
             ' jar when openInfo found a HID device.
@@ -224,14 +220,14 @@ Partial Friend Class frmMain
 
             My.Application.DoEvents()
             Environment.CurrentDirectory = clsBehavior.appPath
-            Shell(texto, CType(dummy2, AppWinStyle), dummy, milisegundos)
+            Shell(texto, CType(constWinStyle, AppWinStyle), constWaitStyle, milisegundos)
 
             Actualiza_estado()
             hideProgressBar()
             Me.Enabled = True
             Me.Show()
         Catch ex As Exception
-            clsBehavior.caught(1, 1, ex, 1)
+            clsBehavior.caught(ErrClasses.Local, ErrCodes.DEFAULT, ex, 1)
         End Try
     End Function
     Public Function cleanDataFile(ByVal isrx As Boolean) As Boolean
@@ -253,7 +249,7 @@ Partial Friend Class frmMain
                 msgProp = msgProp & "Archivo: " & miArchivo
                 showErrorOnToolStrip(msgProp)
             End If
-            clsBehavior.caught(1, 1, ex, 3)
+            clsBehavior.caught(ErrClasses.Local, ErrCodes.DEFAULT, ex, 3)
         End Try
     End Function
     Public Function cleanInfoFile(ByVal isrx As Boolean) As Boolean
@@ -273,7 +269,7 @@ Partial Friend Class frmMain
                 msgProp = msgProp & "Archivo: " & miArchivo
                 showErrorOnToolStrip(msgProp)
             End If
-            clsBehavior.caught(1, 1, ex, 3)
+            clsBehavior.caught(ErrClasses.Local, ErrCodes.DEFAULT, ex, 3)
         End Try
     End Function
     Private Sub Traer_Programacion_y_agenda()
@@ -344,9 +340,9 @@ Partial Friend Class frmMain
             End If
             'validate only magic init numbers 170, 85, 42 to verify the file
             If DataBuffer(31) = 170 And DataBuffer(32) = 85 And DataBuffer(33) = 42 And _
-                (DataBuffer(34) = MAX_INTERNOS Or DataBuffer(34) = 161) Then
-                ' The header is accepted only if bytes 31 to 33 match and byte 34 is MAX_INTERNOS
-                ' (160) or 161. Only then is isHID changed; otherwise it keeps its previous value,
+                (DataBuffer(34) = 160 Or DataBuffer(34) = 161) Then
+                ' The header is accepted only if bytes 31 to 33 match and byte 34 is 160
+                ' or 161. Only then is isHID changed; otherwise it keeps its previous value,
                 ' which invokeUSBP later relies on.
                 openInfo = True
                 If DataBuffer(34) = 161 Then
@@ -581,19 +577,18 @@ Partial Friend Class frmMain
         Actualiza_estado()
     End Sub
     Private Sub Actualiza_estado()
-        Dim idx As Integer = 0
         ' Preattention is overridden before the panels below are written, so the preattention
         ' panel shows the overridden state.
         overridePreat()
         Select Case Module1.Estado.Programa
             Case ORIGEN_PROGRAMA.OP_FABRICA
-                sbStatusBar.Items(idx).Text = "PROG: de fábrica"
+                sbStatusBar.Items(idxPanelProgSB).Text = "PROG: de fábrica"
             
             Case ORIGEN_PROGRAMA.OP_ARCHIVO
-                sbStatusBar.Items(idx).Text = "PROG: de archivo"
+                sbStatusBar.Items(idxPanelProgSB).Text = "PROG: de archivo"
             
             Case ORIGEN_PROGRAMA.OP_CENTRAL
-                sbStatusBar.Items(idx).Text = "PROG: de central"
+                sbStatusBar.Items(idxPanelProgSB).Text = "PROG: de central"
         End Select
 
         sbStatusBar.Items(1).Text = "ARCHIVO"

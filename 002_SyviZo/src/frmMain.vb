@@ -147,8 +147,8 @@ Imports System.Runtime.InteropServices
     ''' <summary>
     ''' The number is the upper bound, not the length: 161 slots, indexes 0 to 160.
     ''' </summary>
-    Public arrayFlex(160) As Integer
-    Public arrayBase(160) As Integer
+    Public arrayFlex(MAX_INTERNOS) As Integer
+    Public arrayBase(MAX_INTERNOS) As Integer
     Public arrayBaseMax As Integer
     Public saveAsMap As Boolean = False
     ''' <summary>
