@@ -77,7 +77,7 @@ Partial Module Module1
         End Select
     End Function
 
-    Public Sub analiza_edicion_propiedad(ByVal valor As String, ByVal prop As String, ByVal num As Short, ByVal flag As Boolean)
+    Public Sub analiza_edicion_propiedad(ByVal valor As String, ByVal prop As String, ByVal num As Short, ByVal fila_de_tabla As Boolean)
         Dim c() As String
         Dim actual As String
         Dim codigos() As Integer
@@ -98,11 +98,11 @@ Partial Module Module1
             If actual = .Cadena_No_asignado Then actual = ""
             Select Case c(1)
                 Case "L", "L_AT", "L_MP", "N"
-                    ' flag (filas de tablas de internos) deja escribir el número en la lista
+                    ' fila_de_tabla (filas de tablas de internos) deja escribir el número en la lista
                     opciones_lista(c, codigos, textos)
                     .Lista = textos
                     .indice = Array.IndexOf(codigos, valor_lista(c, num))
-                    .Editor = If(flag, Editor_de_propiedades.LISTA_EDITABLE, Editor_de_propiedades.LISTA_FIJA)
+                    .Editor = If(fila_de_tabla, Editor_de_propiedades.LISTA_EDITABLE, Editor_de_propiedades.LISTA_FIJA)
                 Case "H"
                     ' Combo2 sobrescribe 5 caracteres; "No asignado" queda elegido si no hay hora
                     .Editor = Editor_de_propiedades.LISTA_EDITABLE
@@ -112,8 +112,8 @@ Partial Module Module1
                     .indice = If(actual = "", 1, 0)
                 Case "FL", "FLN", "IF", "I", "I_NA", "I_VM_NA", "D", "DE", "DI", "IPD", "T"
                     .Editor = Editor_de_propiedades.TEXT_BOX
-                    ' flag (tablas de números, códigos y RALL) admite * como comodín
-                    .Admite_asterisco = flag And (c(1) = "D" Or c(1) = "DI")
+                    ' fila_de_tabla (tablas de números, códigos y RALL) admite * como comodín
+                    .Admite_asterisco = fila_de_tabla And (c(1) = "D" Or c(1) = "DI")
                     .Long_maxima = If(c(1) = "T", campo(c, 3), If(c(1).StartsWith("D") Or c(1) = "IPD", campo(c, 4), 3))
                     If c(1) = "IPD" Then actual = lee_digitos(posicion(c, num), 12)
                     ' La tecla que abrió el editor empieza el texto

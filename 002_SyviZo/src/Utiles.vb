@@ -75,28 +75,28 @@ Module Utiles
 	End Sub
 
 	Public Sub InitProgram()
-		Dim tmp, tmp2, tmp3 As String
+		Dim sPuerto, sPBX, sIPints As String
 		sINIFile = My.Application.Info.DirectoryPath & "\ProgCallavia.INI"
 
-		tmp = sGetINI(sINIFile, "Settings", "Puerto", "?")
+		sPuerto = sGetINI(sINIFile, "Settings", "Puerto", "?")
 
 		' "?" doubles as the missing marker, so a stored "?" is also replaced by the default.
-		If tmp = "?" Then
+		If sPuerto = "?" Then
             writeINI(sINIFile, "Settings", "Puerto", "1")
             Num_puerto = 1
         Else
             ' Val reads only the leading number, e.g. "3x" gives 3 and text gives 0; above 32767,
             ' CShort throws.
-            Num_puerto = CShort(Val(tmp))
+            Num_puerto = CShort(Val(sPuerto))
         End If
 
-		tmp2 = sGetINI(sINIFile, "Settings", "PBX", "?")
+		sPBX = sGetINI(sINIFile, "Settings", "PBX", "?")
 
-		If tmp2 = "?" Then
+		If sPBX = "?" Then
             writeINI(sINIFile, "Settings", "PBX", "1")
             Num_PBX = 1
         Else
-            Num_PBX = CShort(Val(tmp2))
+            Num_PBX = CShort(Val(sPBX))
             ' Also catches non-numeric text, which Val turns into 0.
             If Num_PBX <= 0 Then
                 ' Existe PBX, pero su valor no es válido
@@ -110,13 +110,13 @@ Module Utiles
             End If
         End If
 
-		tmp3 = sGetINI(sINIFile, "Settings", "IPints", "?")
+		sIPints = sGetINI(sINIFile, "Settings", "IPints", "?")
 
-		If tmp3 = "?" Then
+		If sIPints = "?" Then
             writeINI(sINIFile, "Settings", "IPints", "0")
             IPints = 0
         Else
-            IPints = CShort(Val(tmp3))
+            IPints = CShort(Val(sIPints))
         End If
 
         clsPBX.setPortParameters(Num_puerto)

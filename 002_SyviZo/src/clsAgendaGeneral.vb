@@ -12,7 +12,7 @@ Friend Class clsAgendaGeneral
     ''' Index 0 is unused. Entries 1 to 50 are filled only by MostrarPropiedades, so it must run
     ''' before editing or calculating.
     ''' </summary>
-    Private p(50) As String 'matriz de propiedades programables:
+    Private p(NUM_ENTRADAS_AGENDA_GEN) As String 'matriz de propiedades programables:
 
     Public Function editar_propiedad(ByRef accion As Acciones_de_edicion, ByRef valor As String, ByRef fila As Short) As Object
         ' si se pide la edición de una propiedad: se le asignan los parámetros adecuados
@@ -44,7 +44,7 @@ Friend Class clsAgendaGeneral
         MostrarPropiedades = Nothing
         ListaProp.Cols = 2
         ' One header row plus the 50 entries.
-        ListaProp.Rows = 51
+        ListaProp.Rows = NUM_ENTRADAS_AGENDA_GEN + 1
         With ListaProp
             .Col = 0
             .Row = 0
@@ -56,7 +56,7 @@ Friend Class clsAgendaGeneral
             .Col = 1
             .Text = "Valor"
             .CellFontBold = True
-            For i = 1 To 50
+            For i = 1 To NUM_ENTRADAS_AGENDA_GEN
                 ' Entries lie four apart, so entry 3 starts at clsINICIO_AGENDA_GEN plus 8. Str
                 ' puts a leading space before each number.
                 p(i) = "Entrada número " & Str(i) & ",D," & Str(clsPBX.clsINICIO_AGENDA_GEN + 4 * (i - 1)) & ",0,16"

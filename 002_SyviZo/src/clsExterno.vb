@@ -90,9 +90,8 @@ Friend Class clsExterno
     ''' row is assigned.
     ''' </summary>
     Public Sub crear_propiedades()
-        Dim no_numero As Short
-        no_numero = 0
-        no_numero = getPbxID()
+        Dim id_central As Short
+        id_central = getPbxID()
 
 
         If clsNUM_PA = 0 Then
@@ -101,14 +100,14 @@ Friend Class clsExterno
             ReDim p(5)
         ElseIf clsNUM_PA = 2 Then
             ' Model 7 also fills the attention-group rows p(7) and p(8).
-            If no_numero = 7 Then
+            If id_central = ID.SLX_824 Then
                 ReDim p(8)
             Else
                 ReDim p(6)
             End If
         Else
             ' Models 11, 5 and 8 also fill p(9) and p(10).
-            If no_numero = 11 Or no_numero = 5 Or no_numero = 8 Then
+            If id_central = ID.CIO_160 Or id_central = ID.TKX_ID Or id_central = ID.CIO_64 Then
                 ReDim p(10)
             Else
                 ReDim p(8)
@@ -174,7 +173,7 @@ Friend Class clsExterno
                 p(4) = "Preatención/DISA 1,L," & Str(clsINICIO_LU_PREAT) & ",1,0,2,0,Preatendedor y DISA no habilitados,1,Preatendedor habilitado en diurno,2,Preatendedor habilitado en nocturno,3,Preatendedor habilitado siempre,5,Preatendedor y DISA habilitados en diurno,6,Preatendedor y DISA habilitados en nocturno,7,Preatendedor y DISA habilitados siempre."
                 p(5) = "Preatención/DISA 2,L," & Str(clsINICIO_LU_PREAT) & ",1,3,5,0,Preatendedor y DISA no habilitados,1,Preatendedor habilitado en diurno,2,Preatendedor habilitado en nocturno,3,Preatendedor habilitado siempre,5,Preatendedor y DISA habilitados en diurno,6,Preatendedor y DISA habilitados en nocturno,7,Preatendedor y DISA habilitados siempre."
                 p(6) = "Temporización,L," & Str(clsPROG_LU) & ",1,13,15,0,2 minutos,1,5 minutos,2,10 minutos,3,Sin límite"
-                If no_numero = 7 Then
+                If id_central = ID.SLX_824 Then
                     p(7) = "Grupo de Atención Diurno,L," & Str(clsDATOS_GRUPOS_LU) & ",1,11,15,0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9,10,10,11,11,12,12,13,13,14,14,15,15,16,16,17,17,18,18,19,19,20,20,21,21,22,22,23,23,24,24,25,25"
                     p(8) = "Grupo de Atención Nocturno,L," & Str(clsDATOS_GRUPOS_LU) & ",1,6,10,0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9,10,10,11,11,12,12,13,13,14,14,15,15,16,16,17,17,18,18,19,19,20,20,21,21,22,22,23,23,24,24,25,25"
                 End If
@@ -200,7 +199,7 @@ Friend Class clsExterno
             p(6) = "Preatención/DISA 3,L," & Str(clsINICIO_LU_PREAT) & ",1,6,8,0,Preatendedor y DISA no habilitados,1,Preatendedor habilitado en diurno,2,Preatendedor habilitado en nocturno,3,Preatendedor habilitado siempre,5,Preatendedor y DISA habilitados en diurno,6,Preatendedor y DISA habilitados en nocturno,7,Preatendedor y DISA habilitados siempre."
             p(7) = "Preatención/DISA 4,L," & Str(clsINICIO_LU_PREAT) & ",1,9,11,0,Preatendedor y DISA no habilitados,1,Preatendedor habilitado en diurno,2,Preatendedor habilitado en nocturno,3,Preatendedor habilitado siempre,5,Preatendedor y DISA habilitados en diurno,6,Preatendedor y DISA habilitados en nocturno,7,Preatendedor y DISA habilitados siempre."
             p(8) = "Temporización,L," & Str(clsPROG_LU) & ",1,13,15,0,2 minutos,1,5 minutos,2,10 minutos,3,Sin límite"
-            If no_numero = 11 Or no_numero = 5 Or no_numero = 8 Then
+            If id_central = ID.CIO_160 Or id_central = ID.TKX_ID Or id_central = ID.CIO_64 Then
                 p(9) = "Grupo de Atención Diurno,L," & Str(clsDATOS_GRUPOS_LU) & ",1,11,15,0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9,10,10,11,11,12,12,13,13,14,14,15,15,16,16,17,17,18,18,19,19,20,20,21,21,22,22,23,23,24,24,25,25"
                 p(10) = "Grupo de Atención Nocturno,L," & Str(clsDATOS_GRUPOS_LU) & ",1,6,10,0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9,10,10,11,11,12,12,13,13,14,14,15,15,16,16,17,17,18,18,19,19,20,20,21,21,22,22,23,23,24,24,25,25"
             End If

@@ -16,13 +16,13 @@ Friend Class clsGrupoAt
     Public Function getInternosList() As String
         Dim i As Integer
         Dim res As String
-        Dim limIntPrefix As Integer
+        Dim ultimo_indice As Integer
         res = ""
         ' Returns a leading comma, then for each index the index and the index plus 100. With
         ' clsNUM_INTERNOS + clsIPints = 3 the result is ",0,100,1,101,2,102".
-        limIntPrefix = clsPBX.clsNUM_INTERNOS - 1 + clsPBX.clsIPints
-        For i = 0 To limIntPrefix
-            res += "," & (i).ToString & "," & (i + 100).ToString
+        ultimo_indice = clsPBX.clsNUM_INTERNOS - 1 + clsPBX.clsIPints
+        For i = 0 To ultimo_indice
+            res += "," & (i).ToString & "," & (i + PrimerInterno).ToString
         Next
         getInternosList = res
     End Function

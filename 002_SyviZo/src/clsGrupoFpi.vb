@@ -23,7 +23,7 @@ Friend Class clsGrupoFpi
         ' i + 44544 and i + 100. With limite = 1 the result is ",44544,100,44545,101".
         limite = CShort(clsPBX.clsNUM_INTERNOS - 1 + clsPBX.clsIPints)
         For i = 0 To limite
-            res += "," & (i + 44544).ToString & "," & (i + 100).ToString
+            res += "," & (i + 44544).ToString & "," & (i + PrimerInterno).ToString
         Next
         getInternosListWithPrefix = res
     End Function

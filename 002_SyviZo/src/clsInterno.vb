@@ -221,7 +221,7 @@ Friend Class clsInterno
         Dim miCod As Short
 
         ' miCod is Miclave_num + 99, so 114 is extension 15.
-        miCod = Miclave_num - 1 + 100
+        miCod = Miclave_num - 1 + PrimerInterno
 
         If (Miclave_num - 1) Mod 8 < 4 Then
             ReturnValue = True

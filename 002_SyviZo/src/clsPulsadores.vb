@@ -49,7 +49,7 @@ Friend Class clsPulsadores
         Dim i As Integer
         Dim temp As String = ""
         For i = 0 To clsPBX.clsNUM_INTERNOS - 1
-            temp = temp & "," & i.ToString & "," & (i + 100).ToString
+            temp = temp & "," & i.ToString & "," & (i + PrimerInterno).ToString
         Next
         getInternosList = temp
     End Function

@@ -20,7 +20,7 @@ Friend Class clsT_RALL
         Dim i As Integer
         getGruposTomaList = ""
         For i = 0 To clsNUM_INTERNOS - 1
-            getGruposTomaList = getGruposTomaList & "," & i.ToString & "," & (100 + i).ToString
+            getGruposTomaList = getGruposTomaList & "," & i.ToString & "," & (PrimerInterno + i).ToString
         Next i
     End Function
 

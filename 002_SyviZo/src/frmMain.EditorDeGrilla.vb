@@ -200,8 +200,8 @@ Partial Friend Class frmMain
 		Combo2.SelectionLength = 0
 		
 		' Delete is cancelled, so the time keeps its fixed layout.
-		If KeyCode = 46 Then eventArgs.Handled = True
-		If KeyCode = 8 Then
+		If KeyCode = Keys.Delete Then eventArgs.Handled = True
+		If KeyCode = Keys.Back Then
 			If Combo2.SelectionStart > 0 Then
 				Combo2.SelectionStart = Combo2.SelectionStart - 1
 			End If
@@ -365,7 +365,7 @@ SALIDA:
 	
 	Private Sub editor_lost_focus()
 		Dim accion As Acciones_de_edicion
-		Dim coleccion1 As String
+		Dim texto_editado As String
 		
 		If Editor Is Nothing Then Exit Sub
 		
@@ -375,17 +375,17 @@ SALIDA:
 				Case Editor_de_propiedades.LISTA_FIJA
 					'//cause que al pasar de linea con esta foc se lleve el valor
 					accion = Acciones_de_edicion.Guardar_edicion
-					coleccion1 = Combo1.Text
-					editar_propiedad(accion, coleccion1, fila_en_edicion, col_en_edicion)
+					texto_editado = Combo1.Text
+					editar_propiedad(accion, texto_editado, fila_en_edicion, col_en_edicion)
 				Case Editor_de_propiedades.TEXT_BOX
 					'//cause que al pasar de linea con esta foc se lleve el valor
 					accion = Acciones_de_edicion.Guardar_edicion
-					coleccion1 = Text1.Text
-					editar_propiedad(accion, coleccion1, fila_en_edicion, col_en_edicion)
+					texto_editado = Text1.Text
+					editar_propiedad(accion, texto_editado, fila_en_edicion, col_en_edicion)
 				Case Editor_de_propiedades.LISTA_EDITABLE
 					accion = Acciones_de_edicion.Guardar_edicion
-					coleccion1 = Combo2.Text
-					editar_propiedad(accion, coleccion1, fila_en_edicion, col_en_edicion)
+					texto_editado = Combo2.Text
+					editar_propiedad(accion, texto_editado, fila_en_edicion, col_en_edicion)
 			End Select
 			
 			If edicion_prop.Resultado <> RESULTADOS_EDICION.VALIDO Then 

@@ -4,7 +4,7 @@ Partial Friend Class frmMain
     ' Eventos para el menú emergente
     Private Sub HandleMouseUp(ByVal Control As Object, ByVal e As MouseEventArgs)
 
-        Dim id_pre, id_anu As String
+        Dim id_pre, nombre_msj As String
         Dim treeName As String
         Dim clave As String
 
@@ -72,7 +72,7 @@ Partial Friend Class frmMain
             End If
             If treeName.Equals("msje") And e.Button = Windows.Forms.MouseButtons.Right Then
                 id_pre = getParentTag(Clave_nodo_visible)
-                id_anu = Central.DISAs.Item(id_pre).colMsjs.Item(Clave_nodo_visible).Nombre
+                nombre_msj = Central.DISAs.Item(id_pre).colMsjs.Item(Clave_nodo_visible).Nombre
                 If (clsPBX.pbxID = 4) Then
                     ContextMenuStrip2.Show(CType(Control, Control), New Point(e.X, e.Y))
                 End If
@@ -280,20 +280,20 @@ Partial Friend Class frmMain
         If strTreeV.Equals("msje") Then
 
             Dim id_pre As String
-            Dim id_anu As String
+            Dim nombre_msj As String
             id_pre = getParentTag(Clave_nodo_visible)
-            id_anu = Central.DISAs.Item(id_pre).colMsjs.Item(Me.Clave_nodo_visible).Nombre
+            nombre_msj = Central.DISAs.Item(id_pre).colMsjs.Item(Me.Clave_nodo_visible).Nombre
             ' Only the character at position 5 of the parent key is read, so the parent index is a
             ' single digit 0-9, giving P1 to P9.
             NroPre = 1 + Convert.ToInt16(id_pre.Substring(5, 1))
             ' The message number is the two characters at positions 9-10 of the message name. For
             ' example, "07" gives 7. A name shorter than 11 characters, or non-digits there,
             ' throws.
-            NroMsg = Convert.ToInt16(id_anu.Substring(9, 2))
+            NroMsg = Convert.ToInt16(nombre_msj.Substring(9, 2))
             cms2_pre = NroPre
             cms2_msg = NroMsg
             NroDe = CShort(Convert.ToInt32(clave))
-            clave2 = " P" & NroPre.ToString & ": " & id_anu
+            clave2 = " P" & NroPre.ToString & ": " & nombre_msj
             ToolStripTextBox2.Text = clave2
         End If
 

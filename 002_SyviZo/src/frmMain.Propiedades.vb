@@ -286,12 +286,12 @@ Partial Friend Class frmMain
     End Sub
     Public Sub showFrameNoDatos(nodoname As String)
         Dim NombreCat As String = ""
-        Dim setIndex As Integer = -1
+        Dim numero_interno As Integer = -1
         If nodoname.Equals("enll") Then
             ' The extension number is the numeric part of the visible key from the sixth character
             ' on, plus 100. A part of 3 gives "Int. 103".
-            setIndex = Integer.Parse(Clave_nodo_visible.Substring(5)) + 100
-            NombreCat = "Entrada de llamadas (Int. " & setIndex.ToString & ")"
+            numero_interno = Integer.Parse(Clave_nodo_visible.Substring(5)) + PrimerInterno
+            NombreCat = "Entrada de llamadas (Int. " & numero_interno.ToString & ")"
         ElseIf nodoname.Equals("cent") Then
             ' The exchange's name comes from the root node. IP extensions are found under the
             ' "voip" node. Every other category must be a direct child of the root node, stored

@@ -63,31 +63,31 @@ Partial Friend Class frmMain
         ' of "0" (48) counts as incoming calls configured.
         If getVMPortData(port01, 0) > Asc("0") Then
             ' The user sees the port as slot value + 100, so a stored 5 is reported as 105.
-            warningstr = warningstr & "El puerto de VoiceMail " & (port01 + 100).ToString & " tiene configurada llamadas entrantes en diurno." & vbNewLine
+            warningstr = warningstr & "El puerto de VoiceMail " & (port01 + PrimerInterno).ToString & " tiene configurada llamadas entrantes en diurno." & vbNewLine
         End If
         If getVMPortData(port01, 1) > Asc("0") Then
-            warningstr = warningstr & "El puerto de VoiceMail " & (port01 + 100).ToString & " tiene configurada llamadas entrantes en nocturno." & vbNewLine
+            warningstr = warningstr & "El puerto de VoiceMail " & (port01 + PrimerInterno).ToString & " tiene configurada llamadas entrantes en nocturno." & vbNewLine
         End If
 
         If getVMPortData(port02, 0) > Asc("0") Then
-            warningstr = warningstr & "El puerto de VoiceMail " & (port02 + 100).ToString & " tiene configurada llamadas entrantes en diurno." & vbNewLine
+            warningstr = warningstr & "El puerto de VoiceMail " & (port02 + PrimerInterno).ToString & " tiene configurada llamadas entrantes en diurno." & vbNewLine
         End If
         If getVMPortData(port02, 1) > Asc("0") Then
-            warningstr = warningstr & "El puerto de VoiceMail " & (port02 + 100).ToString & " tiene configurada llamadas entrantes en nocturno." & vbNewLine
+            warningstr = warningstr & "El puerto de VoiceMail " & (port02 + PrimerInterno).ToString & " tiene configurada llamadas entrantes en nocturno." & vbNewLine
         End If
 
         If getVMPortData(port03, 0) > Asc("0") Then
-            warningstr = warningstr & "El puerto de VoiceMail " & (port03 + 100).ToString & " tiene configurada llamadas entrantes en diurno." & vbNewLine
+            warningstr = warningstr & "El puerto de VoiceMail " & (port03 + PrimerInterno).ToString & " tiene configurada llamadas entrantes en diurno." & vbNewLine
         End If
         If getVMPortData(port03, 1) > Asc("0") Then
-            warningstr = warningstr & "El puerto de VoiceMail " & (port03 + 100).ToString & " tiene configurada llamadas entrantes en nocturno." & vbNewLine
+            warningstr = warningstr & "El puerto de VoiceMail " & (port03 + PrimerInterno).ToString & " tiene configurada llamadas entrantes en nocturno." & vbNewLine
         End If
 
         If getVMPortData(port04, 0) > Asc("0") Then
-            warningstr = warningstr & "El puerto de VoiceMail " & (port04 + 100).ToString & " tiene configurada llamadas entrantes en diurno." & vbNewLine
+            warningstr = warningstr & "El puerto de VoiceMail " & (port04 + PrimerInterno).ToString & " tiene configurada llamadas entrantes en diurno." & vbNewLine
         End If
         If getVMPortData(port04, 1) > Asc("0") Then
-            warningstr = warningstr & "El puerto de VoiceMail " & (port04 + 100).ToString & " tiene configurada llamadas entrantes en nocturno." & vbNewLine
+            warningstr = warningstr & "El puerto de VoiceMail " & (port04 + PrimerInterno).ToString & " tiene configurada llamadas entrantes en nocturno." & vbNewLine
         End If
 
         ' Only the first slot is checked. When voicemail controls preattention, an empty first
@@ -170,7 +170,7 @@ Partial Friend Class frmMain
         i = 0
         colbyrow = 0
         Dim base, flex As String
-        base = "" : flex = "" : Dim charge As Boolean = False
+        base = "" : flex = "" : Dim separador_puesto As Boolean = False
         str = "Esta tabla presenta la información, para " & clsPBX.getFullName(clsPBX.pbxID) & "," & vbNewLine & _
                    "en formato: base [flexible]." & vbNewLine & vbNewLine
         Dim col_per_row As Integer = 4
@@ -207,12 +207,12 @@ Partial Friend Class frmMain
                 colbyrow = colbyrow + 1
                 str = str & vbNewLine
             End If
-            ' The extra blank line is added at most once (charge). Without IP functions the loop
+            ' The extra blank line is added at most once (separador_puesto). Without IP functions the loop
             ' stops at the break point, so the listing and the count cover only the extensions
             ' before it.
-            If insertSeparator(i, col_per_row) And Not charge Then
+            If insertSeparator(i, col_per_row) And Not separador_puesto Then
                 str = str & vbNewLine
-                charge = True
+                separador_puesto = True
                 If Not clsBehavior.s_enable.s_ip_functions Then Exit For
             End If
         Next
@@ -244,7 +244,7 @@ Partial Friend Class frmMain
         str2 = ""
         Dim i As Integer
         Dim colbyrow As Integer = 0
-        Dim cantFlexPerGroup As Integer = 1
+        Dim miembro As Integer = 1
         Dim nameGrp, numStr As String
         Dim col_per_row As Integer = 4
         numStr = ""
@@ -260,11 +260,11 @@ Partial Friend Class frmMain
             ' last group. The tree selection is set again after the loop.
             Grupo.MostrarPropiedades(ListaPropiedades)
             lastline = ""
-            For cantFlexPerGroup = 1 To 12
-                If (Grupo.calcular_propiedad(cantFlexPerGroup).Equals("No asignada")) Then
+            For miembro = 1 To 12
+                If (Grupo.calcular_propiedad(miembro).Equals("No asignada")) Then
                     numStr = "NA"
                 Else
-                    numStr = Grupo.calcular_propiedad(cantFlexPerGroup)
+                    numStr = Grupo.calcular_propiedad(miembro)
                 End If
                 lastline = lastline & numStr & ", "
             Next
@@ -356,7 +356,7 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub mnuToolsOptions_Click()
-        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmOptions, 1, Me)        ' Show options form
+        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmOptions, VB6.FormShowConstants.Modal, Me)        ' Show options form
     End Sub
 
 
@@ -365,7 +365,7 @@ Partial Friend Class frmMain
 
     End Sub
     Private Sub mnuViewOptions_Click()
-        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmOptions, 1, Me)        ' Show options form
+        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmOptions, VB6.FormShowConstants.Modal, Me)        ' Show options form
 
     End Sub
 
@@ -580,7 +580,7 @@ Partial Friend Class frmMain
         showOnToolStrip("Seleccionar la central inteligente y el puerto de comunicación")
         ' Mode 1 shows frmCentral modally, so the tool strip and progress bar are hidden only
         ' after that form closes.
-        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmCentral, 1, Me)
+        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmCentral, VB6.FormShowConstants.Modal, Me)
         hideToolStrip()
         hideProgressBar()
     End Sub
@@ -599,7 +599,7 @@ Partial Friend Class frmMain
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         showProgressBar()
-        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmCentral, 1, Me)
+        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmCentral, VB6.FormShowConstants.Modal, Me)
         hideProgressBar()
     End Sub
 
