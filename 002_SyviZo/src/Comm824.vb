@@ -111,7 +111,7 @@ Falla_recepcion:
             End If
         Next i
 
-        If id_pbx = 1 Then
+        If id_pbx = ID.TEKNA_1296 Then
             num_paginas = 6
         Else
             num_paginas = 3
@@ -674,7 +674,7 @@ Falla_envio:
 
         Next i
 
-        If id_pbx = 1 Then
+        If id_pbx = ID.TEKNA_1296 Then
             qty_p = 5
         Else
             qty_p = 2
@@ -684,7 +684,7 @@ Falla_envio:
             perc = 16 * 100 / 23 + i * 100 / 23
             updateInfoOnProgress("Enviando PR", perc)
 
-            If id_pbx = 1 Then
+            If id_pbx = ID.TEKNA_1296 Then
                 If qty_p = 5 Then
                     aux = Hex(clsPBX.clsINICIO_LU_PREAT / 128 + i)
                 Else

@@ -61,12 +61,12 @@ Friend Class clsAgendaIndividual
     Public Sub crear_propiedades()
         ' pbxID 11, 5, 8 and 7 get 25 entries. Other values get 50, and only pbxID 4 uses an
         ' offset of 196.
-        If clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Then
+        If clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Then
             ReDim p(25)
             offset = 100
         Else
             ReDim p(50)
-            If clsPBX.pbxID = 4 Then
+            If clsPBX.pbxID = clsPBX.ID.AVIU_208 Then
                 offset = 196
             Else
                 offset = 100

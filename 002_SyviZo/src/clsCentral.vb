@@ -284,11 +284,11 @@ Friend Class clsCentral
         Dim nombre_int As String, nombre_msj As String, num_msj As Short, nn As Short
         Dim numPA As Short = clsNUM_PA
         Dim modoPreat As Short = clsPreatMode
-        Dim per As Short = 0
+        Dim id_central As Short = 0
         Dim coli As Short = 0
-        ' per is read once, and the model tests below use it. Some blocks call getPbxID() again
+        ' id_central is read once, and the model tests below use it. Some blocks call getPbxID() again
         ' instead.
-        per = getPbxID()
+        id_central = getPbxID()
         'Nueva central
         mvarInternos = New colInternos
         Nombre = clsCentralName  'modelo de central
@@ -308,10 +308,10 @@ Friend Class clsCentral
         Next
         'internos IP
         If (clsPBX.clsIPints > 0) Then
-            ' IP extension keys continue after the analog ones so the two never collide. For per 8
+            ' IP extension keys continue after the analog ones so the two never collide. For model 8
             ' they start 80 further on, so the first IP key is clsNUM_INTERNOS + 80.
             nn = clsNUM_INTERNOS
-            If per = 8 Then
+            If id_central = ID.CIO_64 Then
                 nn = nn + 80
             End If
             For i = 0 To clsPBX.clsIPints - 1 'internos(anexos)
@@ -327,16 +327,16 @@ Friend Class clsCentral
             nombre_int = "lurn" & Str(i)
             Externos.Add(nombre_int)
             Externos(nombre_int).Miclave = nombre_int
-            ' For per 11, 5 and 8, trunk indices from 16 up are named "Po" and numbered from 1, so
+            ' For model 11, 5 and 8, trunk indices from 16 up are named "Po" and numbered from 1, so
             ' i = 16 gives "Po 1".
-            If (per = 11 Or per = 5 Or per = 8) And i >= 16 Then
+            If (id_central = ID.CIO_160 Or id_central = ID.TKX_ID Or id_central = ID.CIO_64) And i >= 16 Then
                 Externos(nombre_int).Nombre = "Po " & Str(1 + i - 16)
             Else
                 Externos(nombre_int).Nombre = "Lu " & Str(1 + i)
             End If
-            ' This runs after the test above and overrides it for per 7, where "Po" starts at
+            ' This runs after the test above and overrides it for model 7, where "Po" starts at
             ' index 8: i = 8 gives "Po 1".
-            If per = 7 And i >= 8 Then
+            If id_central = ID.SLX_824 And i >= 8 Then
                 Externos(nombre_int).Nombre = "Po " & Str(1 + i - 8)
             End If
             Externos(nombre_int).crear_propiedades()
@@ -378,7 +378,7 @@ Friend Class clsCentral
 
 
         'grupos de at
-        If (isCIO Or getPbxID() = 7) Then
+        If (isCIO Or getPbxID() = ID.SLX_824) Then
             For i = 0 To clsPBX.clsNUM_GR_AT - 1 'grupos de at
                 nombre_int = "grat" & Str(i)
                 Grupos_de_at.Add(nombre_int)
@@ -388,7 +388,7 @@ Friend Class clsCentral
             Next
         End If
         'grupos de fpi
-        If (getPbxID() = 9 Or getPbxID() = 10 Or getPbxID() = 7 Or isCIO = True) Then
+        If (getPbxID() = ID.CIO_PPT Or getPbxID() = ID.AVIU_PPT Or getPbxID() = ID.SLX_824 Or isCIO = True) Then
             For i = 0 To clsPBX.clsNUM_GR_FPI - 1 'grupos de fpi
                 nombre_int = "gfpi" & Str(i)
                 Grupos_de_fpi.Add(nombre_int)
@@ -399,7 +399,7 @@ Friend Class clsCentral
         End If
 
         'grupos de puls
-        If (getPbxID() = 9) Then
+        If (getPbxID() = ID.CIO_PPT) Then
             For i = 0 To clsPBX.clsNUM_GR_PULS - 1
                 nombre_int = "puls" & Str(i)
                 Grupos_de_puls.Add(nombre_int)
@@ -424,7 +424,7 @@ Friend Class clsCentral
         End If
 
         'grupos de puls
-        If (getPbxID() = 10) Then
+        If (getPbxID() = ID.AVIU_PPT) Then
             For i = 0 To clsPBX.clsNUM_GR_PULS - 1
                 nombre_int = "puls" & Str(i)
                 Grupos_de_puls.Add(nombre_int)
@@ -458,10 +458,10 @@ Friend Class clsCentral
             ' gaps in the numbers.
             InternosAndroides(nombre_int).Nombre = "Interno Android" & Str(i + 100 + clsOFFSET_ANDROID)
             InternosAndroides(nombre_int).crear_propiedades()
-            ' Changing i inside the loop skips indices for per 5 and 8: after i = 3 it becomes 7
+            ' Changing i inside the loop skips indices for model 5 and 8: after i = 3 it becomes 7
             ' and Next moves to 8, so only 0-3, 8-11, 16-19 and so on are created, and the keys
             ' and numbers have gaps.
-            If (per = 5 Or per = 8) AndAlso (i = 3 Or i = 11 Or i = 19 Or i = 27 Or i = 35 Or i = 43 Or i = 51 Or i = 59) Then
+            If (id_central = ID.TKX_ID Or id_central = ID.CIO_64) AndAlso (i = 3 Or i = 11 Or i = 19 Or i = 27 Or i = 35 Or i = 43 Or i = 51 Or i = 59) Then
                 i = i + 4
             End If
         Next
@@ -521,11 +521,11 @@ Friend Class clsCentral
             DISAs(nombre_int).Miclave = nombre_int
             ' Miclave_num counts from 1, while the key suffix counts from 0.
             DISAs(nombre_int).Miclave_num = i + 1
-            ' With modoPreat = 2, models other than per 3 and 4 add the preattendant count to the
+            ' With modoPreat = 2, models other than model 3 and 4 add the preattendant count to the
             ' name. With clsNUM_PA = 4 the first one reads "Preatendedor 1-4". Trim removes the
             ' space that Str adds.
             If modoPreat = 2 Then 'el tema de los preatendedores reales en modo multiempresa
-                If per = 3 Or per = 4 Then
+                If id_central = ID.AVIU_412 Or id_central = ID.AVIU_208 Then
                     DISAs(nombre_int).Nombre = "Preatendedor " & Str(1 + i)
                 Else
                     DISAs(nombre_int).Nombre = "Preatendedor " & Str(1 + i) & "-" & Str(numPA).Trim(" "c)
@@ -550,7 +550,7 @@ Friend Class clsCentral
                 DISAs(nombre_int).colMsjs(nombre_msj).num_msj = num_msj
                 num_msj = num_msj + 1
             Next
-            If per <> 4 Then '9-x-18 elimino estos 10 msjs para la central inteligente
+            If id_central <> ID.AVIU_208 Then '9-x-18 elimino estos 10 msjs para la central inteligente
                 ' The second block restarts at 6, so numbers 2-5 are never created here. With two
                 ' blocks of ten after it the highest number is 25, still inside the 26-wide block.
                 num_msj = 6
@@ -565,9 +565,9 @@ Friend Class clsCentral
                     num_msj = num_msj + 1
                 Next
             End If
-            ' This block runs only for a per value that also passed the per <> 4 test above, so
+            ' This block runs only for an id_central value that also passed the id_central <> 4 test above, so
             ' num_msj is always 16 here and the numbers run 16-25.
-            If per <> 11 And per <> 5 And per <> 8 And per <> 7 And per <> 3 And per <> 4 And per <> 10 Then
+            If id_central <> ID.CIO_160 And id_central <> ID.TKX_ID And id_central <> ID.CIO_64 And id_central <> ID.SLX_824 And id_central <> ID.AVIU_412 And id_central <> ID.AVIU_208 And id_central <> ID.AVIU_PPT Then
                 For j = 0 To 9
                     nombre_msj = "msje" & Str(num_msj + 26 * i)
                     DISAs(nombre_int).colMsjs.Add(nombre_msj)
@@ -612,12 +612,12 @@ Friend Class clsCentral
 
         'propiedades particulares de cada central
         'central estelar
-        If per = 3 Or per = 4 Or per = 10 Then
+        If id_central = ID.AVIU_412 Or id_central = ID.AVIU_208 Or id_central = ID.AVIU_PPT Then
             ' The array is sized to end exactly at the last entry that coli reaches. Counting the
-            ' rows below, per 3 and 10 fill 1 to 26.
+            ' rows below, model 3 and 10 fill 1 to 26.
             ReDim p(26)
-            If per = 4 Then
-                ' For per 4 the three rows skipped under per <> 4 bring the last index to 23.
+            If id_central = ID.AVIU_208 Then
+                ' For model 4 the three rows skipped under id_central <> 4 bring the last index to 23.
                 ' Adding or removing a row means changing both bounds, or the grid shows an empty
                 ' row or the write goes past the end.
                 ReDim p(23)
@@ -643,8 +643,8 @@ Friend Class clsCentral
             coli = coli + 1
             p(coli) = "Intercalación,L," & Str(clsDATOS_CENTRAL_1) & ",0,4,4,0,Servicio desactivado,1,Servicio activado"
             ' Skipping these rows shifts every later row up by two, so row numbers differ between
-            ' per 4 and the other models.
-            If per <> 4 Then '9-x-18 elimino estas propiedades para CS
+            ' model 4 and the other models.
+            If id_central <> ID.AVIU_208 Then '9-x-18 elimino estas propiedades para CS
                 coli = coli + 1
                 p(coli) = "Registro de entrantes,L," & Str(clsDATOS_CENTRAL_1) & ",0,5,6,0,No se registran,1,Puerto RS232"
                 coli = coli + 1
@@ -660,7 +660,7 @@ Friend Class clsCentral
             p(coli) = "Ruteo automático de llamadas (RALL),L," & Str(clsDATOS_CENTRAL_1) & ",0,12,12,0,Servicio desactivado,1,Servicio activado"
             coli = coli + 1
             p(coli) = "Conexión directa a POSNET,L," & Str(clsDATOS_CENTRAL_2) & ",0,0,0,0,Servicio desactivado,1,Servicio activado"
-            If per <> 4 Then '9-x-18 elimino esta propiedad para CS
+            If id_central <> ID.AVIU_208 Then '9-x-18 elimino esta propiedad para CS
                 coli = coli + 1
                 p(coli) = "Consola virtual NETPRO,L," & Str(clsDATOS_CENTRAL_2) & ",0,1,2,0,Servicio desactivado,1,Servicio activado"
             End If
@@ -684,11 +684,11 @@ Friend Class clsCentral
             p(coli) = "Versión del programador,INF,0," & stoProgrammerVersion & ",0"
             'central de abonado
         Else
-            ' These ReDim bounds match the highest index written below: 29 for per 9, 31 for the
+            ' These ReDim bounds match the highest index written below: 29 for model 9, 31 for the
             ' rest of this group, and 27 for the remaining models. ReDim without Preserve clears
             ' whatever the array held before.
-            If per = 11 Or per = 5 Or per = 8 Or per = 7 Or per = 9 Then
-                If per = 9 Then
+            If id_central = ID.CIO_160 Or id_central = ID.TKX_ID Or id_central = ID.CIO_64 Or id_central = ID.SLX_824 Or id_central = ID.CIO_PPT Then
+                If id_central = ID.CIO_PPT Then
                     ReDim p(29)
                 Else
                     ReDim p(31)
@@ -712,23 +712,23 @@ Friend Class clsCentral
             p(13) = "Restricción de llamadas por tiempo,L," & Str(clsDATOS_CENTRAL_1) & ",0,10,10,0,Servicio desactivado,1,Servicio activado"
             p(14) = "Restricción por tablas de perm. y proh.,L," & Str(clsDATOS_CENTRAL_1) & ",0,11,11,0,Servicio desactivado,1,Servicio activado"
             p(15) = "Ruteo automático de llamadas (RALL),L," & Str(clsDATOS_CENTRAL_1) & ",0,12,12,0,Servicio desactivado,1,Servicio activado"
-            If per = 11 Or per = 5 Or per = 8 Then
+            If id_central = ID.CIO_160 Or id_central = ID.TKX_ID Or id_central = ID.CIO_64 Then
                 p(16) = "Conexión directa a POSNET,L," & Str(clsDATOS_CENTRAL_2) & ",0,0,0,0,Servicio desactivado,"
             Else
                 p(16) = "Conexión directa a POSNET,L," & Str(clsDATOS_CENTRAL_2) & ",0,0,0,0,Servicio desactivado,1,Servicio activado"
             End If
             p(17) = "Consola NET,L," & Str(clsDATOS_CENTRAL_2) & ",0,1,1,0,Servicio desactivado,1,Servicio activado"
-            If per = 11 Or per = 5 Or per = 8 Or per = 7 Or per = 9 Then
+            If id_central = ID.CIO_160 Or id_central = ID.TKX_ID Or id_central = ID.CIO_64 Or id_central = ID.SLX_824 Or id_central = ID.CIO_PPT Then
                 p(18) = "Puerto RS232 #2,L," & Str(clsDATOS_CENTRAL_2) & ",0,1,1,0,Desconectado,1,Consola NET"
             Else
                 p(18) = "Puerto RS232 #2,L," & Str(clsDATOS_CENTRAL_2) & ",0,1,5,0,Desconectado,1,Consola NET,2,Módulo I/O,3,Módulo I/O+Consola NET,17,Voice Mail+Consola NET"
             End If
             p(19) = "Operadora de hot line (num. base),I," & Str(clsNUM_OPERADORA) & ",0,0,8"
-            If per = 11 Or per = 5 Or per = 8 Or per = 7 Or per = 9 Then
+            If id_central = ID.CIO_160 Or id_central = ID.TKX_ID Or id_central = ID.CIO_64 Or id_central = ID.SLX_824 Or id_central = ID.CIO_PPT Then
                 p(20) = "Auxiliar1 de hot line (num. base),I," & Str(clsAUX_HOTLINE1) & ",0,0,8"
                 p(21) = "Auxiliar2 de hot line (num. base),I," & Str(clsAUX_HOTLINE2) & ",0,0,8"
                 p(22) = "Auxiliar3 de hot line (num. base),I," & Str(clsAUX_HOTLINE3) & ",0,0,8"
-                If per = 9 Then
+                If id_central = ID.CIO_PPT Then
                     p(23) = "Dígito para tomar CENTREX,L," & Str(clsDATOS_CENTRAL_3) & ",0,0,3,0,0,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
                     p(24) = "Comando de captura general,L," & Str(clsCOMANDO_CAPTURA) & ",0,0,7,255,Desactivado,16,10,17,11,18,12,19,13,20,14,21,15,22,16,23,17,24,18,25,19,32,20,33,21,34,22,35,23,36,24,37,25,38,26,39,27,40,28,41,29,48,30,49,31,50,32,51,33,52,34,53,35,54,36,55,37,56,38,57,39,64,40,65,41,66,42,67,43,68,44,69,45,70,46,71,47,72,48,73,49,80,50,81,51,82,52,83,53,84,54,85,55,86,56,87,57,88,58,89,59,96,60,97,61,98,62,99,63,100,64,101,65,102,66,103,67,104,68,105,69,112,70,113,71,114,72,115,73,116,74,117,75,118,76,119,77,120,78,121,79,128,80,129,81,130,82,131,83,132,84,133,85,134,86,135,87,136,88,137,89"
                     p(25) = "Transferencia forzada no atendida,L," & Str(clsDATOS_CENTRAL_2) & ",0,6,7,0,LLama al interno que transfirió la llamada,1,Corta y libera la línea"

@@ -69,9 +69,9 @@ Friend Class clsDISA
     Public Sub crear_propiedades()
         ' ReDim without Preserve discards contents, so it runs before any row is assigned. Model 4
         ' keeps 7 rows, the other listed models 17, and every other model keeps the declared 27.
-        If pbxID = 11 Or pbxID = 5 Or pbxID = 8 Or pbxID = 7 Or pbxID = 3 Or pbxID = 4 Then
+        If pbxID = ID.CIO_160 Or pbxID = ID.TKX_ID Or pbxID = ID.CIO_64 Or pbxID = ID.SLX_824 Or pbxID = ID.AVIU_412 Or pbxID = ID.AVIU_208 Then
             ReDim p(17)
-            If pbxID = 4 Then
+            If pbxID = ID.AVIU_208 Then
                 ReDim p(7)
                 p(1) = "Msj. recepción diurno,L," & Str(clsINICIO_CONF_PRE) & ",3,0,15,0,Mensaje 01"
                 p(2) = "Msj. recepción nocturno,L," & Str(clsINICIO_CONF_PRE + 1) & ",3,0,15,1,Mensaje 02"
@@ -87,18 +87,18 @@ Friend Class clsDISA
         ' Same offset as the row above; only the range fields differ, 1,1 versus 0,0.
         p(4) = "DISA por num. de interno,L," & Str(clsINICIO_CONF_PRE + 2) & ",3,1,1,0,No permitido,1,Permitido"
 
-        If pbxID = 11 Or pbxID = 5 Or pbxID = 8 Or pbxID = 7 Then
+        If pbxID = ID.CIO_160 Or pbxID = ID.TKX_ID Or pbxID = ID.CIO_64 Or pbxID = ID.SLX_824 Then
 
             p(5) = "FAX (num. base),I_NA," & Str(clsINICIO_FAX_PRE) & ",1,0,11,0"
-        ElseIf pbxID = 4 Or pbxID = 3 Then
+        ElseIf pbxID = ID.AVIU_208 Or pbxID = ID.AVIU_412 Then
             p(5) = "FAX (num. base),I_NA," & Str(clsINICIO_FAX_PRE) & ",1,0,7,255"
         Else
             p(5) = "FAX (num. base),I_NA," & Str(clsINICIO_FAX_PRE) & ",1,0,15,65535"
         End If
 
 
-        If pbxID = 4 Or pbxID = 3 Then
-            If pbxID = 4 Then
+        If pbxID = ID.AVIU_208 Or pbxID = ID.AVIU_412 Then
+            If pbxID = ID.AVIU_208 Then
                 ' These rows embed the current global value itself rather than an offset.
                 p(6) = "Duración mensaje 01 (seg.),INF,0," & pbxSMMsg1Time & ",0"
                 p(7) = "Duración mensaje 02 (seg.),INF,0," & pbxSMMsg2Time & ",0"
@@ -108,7 +108,7 @@ Friend Class clsDISA
                 p(6) = "Duración mensaje 01 (seg.),DMP," & Str(clsINI_DUR_MSJ_PREAT + 3) & ",15,0,7"
                 p(7) = "Duración mensaje 02 (seg.),DMP," & Str(clsINI_DUR_MSJ_PREAT + 3) & ",15,8,15"
             End If
-        ElseIf pbxID = 7 Then
+        ElseIf pbxID = ID.SLX_824 Then
             p(6) = "Duración mensaje 01 (seg.),INF,0," & pbxSMPreatMsgTimeAdmin & ",0"
             p(7) = "Duración mensaje 02 (seg.),INF,0," & pbxSMPreatMsgTimeAdmin & ",0"
 
@@ -120,12 +120,12 @@ Friend Class clsDISA
 
         ' Model 4 only has p(1) to p(7), and this loop writes up to p(17), so it must stay skipped
         ' for that model.
-        If pbxID <> 4 Then
+        If pbxID <> ID.AVIU_208 Then
 
             ' Fills p(8) to p(17) in pairs: i = 0 gives messages 10 and 11, and i = 4 gives 18 and
             ' 19. Each pair shares offset +3+i and splits the last fields into 0,7 and 8,15.
             For i = 0 To 4
-                If pbxID = 7 Then
+                If pbxID = ID.SLX_824 Then
                     p(2 * i + 8) = "Duración mensaje 1" & Trim(Str(i * 2)) & " (seg.),INF,0," & pbxSMPreatMsgTimeAdmin & ",0"
                     p(2 * i + 9) = "Duración mensaje 1" & Trim(Str(i * 2 + 1)) & " (seg.),INF,0," & pbxSMPreatMsgTimeAdmin & ",0"
                 Else
@@ -137,7 +137,7 @@ Friend Class clsDISA
 
         ' Only models that kept the 27-entry array get here. i = 0 fills p(18) and p(19) at offset
         ' +8, and i = 4 fills p(26) and p(27) at +12.
-        If pbxID <> 11 And pbxID <> 5 And pbxID <> 8 And pbxID <> 7 And pbxID <> 3 And pbxID <> 4 Then
+        If pbxID <> ID.CIO_160 And pbxID <> ID.TKX_ID And pbxID <> ID.CIO_64 And pbxID <> ID.SLX_824 And pbxID <> ID.AVIU_412 And pbxID <> ID.AVIU_208 Then
             For i = 0 To 4
                 p(2 * i + 18) = "Duración mensaje 2" & Trim(Str(i * 2)) & " (seg.),DMP," & Str(clsINI_DUR_MSJ_PREAT + 8 + i) & ",13,0,7"
                 p(2 * i + 19) = "Duración mensaje 2" & Trim(Str(i * 2 + 1)) & " (seg.),DMP," & Str(clsINI_DUR_MSJ_PREAT + 8 + i) & ",13,8,15"

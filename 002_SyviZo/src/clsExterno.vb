@@ -145,7 +145,7 @@ Friend Class clsExterno
         ElseIf clsNUM_PA = 2 Then
             ' On model 7, door entries are key numbers above 8, so Miclave_num 9 shows as door 1.
             ' This ReDim replaces the size set above.
-            If pbxID = 7 And Miclave_num > 8 Then
+            If pbxID = ID.SLX_824 And Miclave_num > 8 Then
                 ReDim p(3)
                 p(1) = "Portero,F," & (Miclave_num - 8).ToString & ",0"
                 ' The +8 offset is used only by these model 7 door rows; the line rows below use
@@ -157,7 +157,7 @@ Friend Class clsExterno
                 p(2) = "Equipación,L," & Str(clsPROG_LU) & ",1,0,2,0,No equipada,1,Marca por pulsos,2,Marca por tonos"
                 Select Case clsNUM_GR_LU
                     Case Is = 8
-                        If pbxID = 7 Then
+                        If pbxID = ID.SLX_824 Then
 
                             p(3) = "Grupo de Toma,L," & Str(clsPROG_LU) & ",1,3,6,0,Sin grupo,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8"
                         Else
@@ -178,7 +178,7 @@ Friend Class clsExterno
                     p(8) = "Grupo de Atención Nocturno,L," & Str(clsDATOS_GRUPOS_LU) & ",1,6,10,0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9,10,10,11,11,12,12,13,13,14,14,15,15,16,16,17,17,18,18,19,19,20,20,21,21,22,22,23,23,24,24,25,25"
                 End If
             End If
-        ElseIf (pbxID = 11 Or pbxID = 5 Or pbxID = 8) And Miclave_num > 16 Then
+        ElseIf (pbxID = ID.CIO_160 Or pbxID = ID.TKX_ID Or pbxID = ID.CIO_64) And Miclave_num > 16 Then
             ReDim p(3)
             p(1) = "Portero,F," & (Miclave_num - 16).ToString & ",0"
             p(2) = "Grupo de Atención Diurno,L," & Str(clsDATOS_GRUPOS_LU) & ",1,11,15,0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9,10,10,11,11,12,12,13,13,14,14,15,15,16,16,17,17,18,18,19,19,20,20,21,21,22,22,23,23,24,24,25,25"
@@ -186,7 +186,7 @@ Friend Class clsExterno
         Else
             p(1) = "Línea urbana,F,1,1"
             p(2) = "Equipación,L," & Str(clsPROG_LU) & ",1,0,2,0,No equipada,1,Marca por pulsos,2,Marca por tonos"
-            If pbxID = 11 Or pbxID = 5 Or pbxID = 8 Then
+            If pbxID = ID.CIO_160 Or pbxID = ID.TKX_ID Or pbxID = ID.CIO_64 Then
                 p(3) = "Grupo de Toma,L," & Str(clsPROG_LU) & ",1,3,6,0,Sin grupo,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
             Else
                 p(3) = "Grupo,L," & Str(clsPROG_LU) & ",1,3,6,0,Sin grupo,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"

@@ -25,7 +25,7 @@ Friend Class clsInterno
             ' below uses this 1-based number.
             Miclave_num = Val(Right(Value, Len(Value) - 4) + 1)
             tmpid = clsNUM_INTERNOS + clsIPreals
-            If getPbxID() = 8 Then
+            If getPbxID() = ID.CIO_64 Then
                 tmpid = tmpid + 80
             End If
             ' Numbers above clsNUM_INTERNOS are IP extensions. Of those, numbers above
@@ -103,23 +103,23 @@ Friend Class clsInterno
 
         'Se ajusta lo visible por interno de acuerdo con lo permitido por el lenguaje (vector maximo).
         Select Case getPbxID()
-            Case 1
+            Case ID.TEKNA_1296
                 mymax = Choose(tabprop, UBound(p), 28, 24)
-            Case 2
+            Case ID.SELENIA_824
                 mymax = Choose(tabprop, UBound(p), 20, 16)
-            Case 3
+            Case ID.AVIU_412
                 mymax = Choose(tabprop, UBound(p), 12, 8)
-            Case 10
+            Case ID.AVIU_PPT
                 mymax = Choose(tabprop, UBound(p), 12, 8)
-            Case 4
+            Case ID.AVIU_208
                 mymax = Choose(tabprop, UBound(p), 6, 4)
             ' No e rows and exactly eight s rows, matching s(1) to s(8). MostrarPropiedades shows
             ' a no-data frame instead of e on these models.
-            Case 5, 8, 9, 11
+            Case ID.TKX_ID, ID.CIO_64, ID.CIO_PPT, ID.CIO_160
                 mymax = Choose(tabprop, UBound(p), 0, 8)
-            Case 6
+            Case ID.TEKNA_1248
                 mymax = Choose(tabprop, UBound(p), 28, 24)
-            Case 7
+            Case ID.SLX_824
                 mymax = Choose(tabprop, UBound(p), 0, 8)
             Case Else
                 mymax = Choose(tabprop, UBound(p), 28, 24)
@@ -138,11 +138,11 @@ Friend Class clsInterno
         tabprop = tabprop + 1
         mymax = getMaxVect(tabprop)
         miContenedor = Choose(tabprop, p, e, s)
-        If pbxID = 7 Or _
-           pbxID = 11 Or _
-           pbxID = 5 Or _
-           pbxID = 8 Or _
-           pbxID = 9 Then
+        If pbxID = ID.SLX_824 Or _
+           pbxID = ID.CIO_160 Or _
+           pbxID = ID.TKX_ID Or _
+           pbxID = ID.CIO_64 Or _
+           pbxID = ID.CIO_PPT Then
 
             ' The reference test holds only when Choose returned the e array itself. The grid is
             ' left untouched when the method returns here.
@@ -227,7 +227,7 @@ Friend Class clsInterno
             ReturnValue = True
         End If
 
-        If pbxID = 7 Then
+        If pbxID = ID.SLX_824 Then
             Select Case miCod
                 ' Extensions 15, 16, 19, 20, 23 and 24. These are exactly the keys slx_calc_reg
                 ' maps, so keep both lists in step.
@@ -237,10 +237,10 @@ Friend Class clsInterno
                     ReturnValue = False
             End Select
         End If
-        If pbxID = 11 Or _
-           pbxID = 5 Or _
-           pbxID = 8 Or _
-           pbxID = 9 Then
+        If pbxID = ID.CIO_160 Or _
+           pbxID = ID.TKX_ID Or _
+           pbxID = ID.CIO_64 Or _
+           pbxID = ID.CIO_PPT Then
             Select Case miCod
                 ' Extensions 7 and 8 of every eight (7, 8, 15, 16 … 63, 64). These are exactly the
                 ' keys calc_reg maps, so keep both lists in step.
@@ -328,24 +328,24 @@ Friend Class clsInterno
         '-----------------
         'Matriz Propiedades Principales
         '-----------------
-        If pabx_n = 1 Or _
-           pabx_n = 6 Or _
-           pabx_n = 11 Or _
-           pabx_n = 5 Or _
-           pabx_n = 8 Or _
-           pabx_n = 7 Or _
-           pabx_n = 9 Then
+        If pabx_n = ID.TEKNA_1296 Or _
+           pabx_n = ID.TEKNA_1248 Or _
+           pabx_n = ID.CIO_160 Or _
+           pabx_n = ID.TKX_ID Or _
+           pabx_n = ID.CIO_64 Or _
+           pabx_n = ID.SLX_824 Or _
+           pabx_n = ID.CIO_PPT Then
             If showInteligente(Miclave_num) Then
-                If pabx_n = 11 Or _
-                   pabx_n = 5 Or _
-                   pabx_n = 8 Or _
-                   pabx_n = 7 Or _
-                   pabx_n = 9 Then
-                    If pabx_n = 11 Or _
-                       pabx_n = 5 Or _
-                       pabx_n = 8 Or _
-                       pabx_n = 9 Then
-                        If pabx_n = 9 Then
+                If pabx_n = ID.CIO_160 Or _
+                   pabx_n = ID.TKX_ID Or _
+                   pabx_n = ID.CIO_64 Or _
+                   pabx_n = ID.SLX_824 Or _
+                   pabx_n = ID.CIO_PPT Then
+                    If pabx_n = ID.CIO_160 Or _
+                       pabx_n = ID.TKX_ID Or _
+                       pabx_n = ID.CIO_64 Or _
+                       pabx_n = ID.CIO_PPT Then
+                        If pabx_n = ID.CIO_PPT Then
                             ReDim p(31)
                         Else
                             ReDim p(30)
@@ -361,16 +361,16 @@ Friend Class clsInterno
                     ReDim p(32)
                 End If
             Else
-                If pabx_n = 11 Or _
-                   pabx_n = 5 Or _
-                   pabx_n = 8 Or _
-                   pabx_n = 7 Or _
-                   pabx_n = 9 Then
-                    If pabx_n = 11 Or _
-                       pabx_n = 5 Or _
-                       pabx_n = 8 Or _
-                       pabx_n = 9 Then
-                        If pabx_n = 9 Then
+                If pabx_n = ID.CIO_160 Or _
+                   pabx_n = ID.TKX_ID Or _
+                   pabx_n = ID.CIO_64 Or _
+                   pabx_n = ID.SLX_824 Or _
+                   pabx_n = ID.CIO_PPT Then
+                    If pabx_n = ID.CIO_160 Or _
+                       pabx_n = ID.TKX_ID Or _
+                       pabx_n = ID.CIO_64 Or _
+                       pabx_n = ID.CIO_PPT Then
+                        If pabx_n = ID.CIO_PPT Then
                             ReDim p(29)
                         Else
                             ReDim p(28)
@@ -388,8 +388,8 @@ Friend Class clsInterno
             End If
             'determinar si es ia, entonces restringir conjunto de propiedades
             If mvarIsIA = True Then
-                If pabx_n = 7 Or pabx_n = 5 Or _
-                   pabx_n = 8 Then
+                If pabx_n = ID.SLX_824 Or pabx_n = ID.TKX_ID Or _
+                   pabx_n = ID.CIO_64 Then
                     ReDim p(2)
                 End If
             End If
@@ -402,23 +402,23 @@ Friend Class clsInterno
             Else
                 p(2) = "Número flexible,FLN," & Str(clsNUM_FLEXIBLE) & ",1,8,11,4,7,0,3"
             End If
-            If pabx_n = 11 _
-            Or pabx_n = 5 _
-            Or pabx_n = 8 Or _
-            pabx_n = 7 Or _
-            pabx_n = 9 Then
+            If pabx_n = ID.CIO_160 _
+            Or pabx_n = ID.TKX_ID _
+            Or pabx_n = ID.CIO_64 Or _
+            pabx_n = ID.SLX_824 Or _
+            pabx_n = ID.CIO_PPT Then
                 If mvarIsIA = False Then
                     p(3) = "Tipo de desvío/No molestar,L," & Str(clsPROG_DESVIOS) & ",1,0,9,127,Sin desvío,128,Inmediato,256,Desvío en no atendida,384,Desvío en ocupado,512,Desvío en no atendida u ocupado,767,No molestar"
                 End If
             Else
                 p(3) = "Tipo de desvío/No molestar,L," & Str(clsPROG_DESVIOS) & ",1,7,9,0,Sin desvío,1,Inmediato,2,Desvío en no atendida,3,Desvío en ocupado,5,No molestar"
             End If
-            If pabx_n = 11 Or _
-               pabx_n = 5 Or _
-               pabx_n = 8 Or _
-               pabx_n = 7 Or _
-               pabx_n = 9 Then
-                If pabx_n = 9 Then
+            If pabx_n = ID.CIO_160 Or _
+               pabx_n = ID.TKX_ID Or _
+               pabx_n = ID.CIO_64 Or _
+               pabx_n = ID.SLX_824 Or _
+               pabx_n = ID.CIO_PPT Then
+                If pabx_n = ID.CIO_PPT Then
                     p(4) = "Número de desvío,IF," & Str(clsNUM_DESVIO) & ",1,0,15"
                     p(5) = "Tonos de aviso,L," & Str(clsPROG_DESVIOS) & ",1,10,10,0,Sin tonos,1,Con tonos"
                     p(6) = "Recibe DISA,L," & Str(clsPROG_DESVIOS) & ",1,11,11,0,Recibe DISA,1,No recibe DISA"
@@ -488,7 +488,7 @@ Friend Class clsInterno
                         p(24) = "Tabla de prohibidos 1,L," & Str(clsPROG_ESPECIAL2) & ",3,7,8,0,Se aplica siempre,1,Se aplica en diurno,2,Se aplica en nocturno,3,No se aplica"
                         p(25) = "Tabla de prohibidos 2,L," & Str(clsPROG_ESPECIAL2) & ",3,9,10,0,Se aplica siempre,1,Se aplica en diurno,2,Se aplica en nocturno,3,No se aplica"
 
-                        If pabx_n = 7 Then
+                        If pabx_n = ID.SLX_824 Then
                             If mvarIsIP = False Then
                                 ' Non-IP extensions on model 7 have POSNET at 26, which moves
                                 ' RALL, Candado and display identification one slot later than in
@@ -570,7 +570,7 @@ Friend Class clsInterno
                 ReDim p(32)
             End If
             Select Case pabx_n
-                Case 2
+                Case ID.SELENIA_824
                     ' On model 2, 1–12 get 29 slots, 13–20 get 30 for the display identification
                     ' written above 12, and 21–24 get 32.
                     Select Case Miclave_num
@@ -581,7 +581,7 @@ Friend Class clsInterno
                         Case 21 To 24
                             ReDim p(32)
                     End Select
-                Case 3
+                Case ID.AVIU_412
                     Select Case Miclave_num
                         Case 1 To 6
                             ReDim p(29)
@@ -590,7 +590,7 @@ Friend Class clsInterno
                         Case 9 To 12
                             ReDim p(29)
                     End Select
-                Case 10
+                Case ID.AVIU_PPT
                     Select Case Miclave_num
                         Case 1 To 6
                             ReDim p(29)
@@ -599,7 +599,7 @@ Friend Class clsInterno
                         Case 9 To 12
                             ReDim p(29)
                     End Select
-                Case 4
+                Case ID.AVIU_208
                     Select Case Miclave_num
                         Case 1 To 4
                             ReDim p(29)
@@ -620,9 +620,9 @@ Friend Class clsInterno
             '¬¬¬ Parametros q se pueden cambiar segun el PBX ¬¬¬
             p(1) = "Número base,F,100,1"
             p(2) = "Número flexible,FL," & Str(clsNUM_FLEXIBLE) & ",1,8,11,4,7,0,3"
-            If pabx_n = 3 _
-              Or pabx_n = 4 _
-              Or pabx_n = 10 Then
+            If pabx_n = ID.AVIU_412 _
+              Or pabx_n = ID.AVIU_208 _
+              Or pabx_n = ID.AVIU_PPT Then
                 p(3) = "Tipo de desvío/No molestar,L," & Str(clsPROG_DESVIOS) & ",1,7,9,0,Sin desvío,1,Inmediato,2,Desvío en no atendida,3,Desvío en ocupado,4,Desvío en no atendida u ocupado,5,No molestar"
             Else
                 p(3) = "Tipo de desvío/No molestar,L," & Str(clsPROG_DESVIOS) & ",1,7,9,0,Sin desvío,1,Inmediato,2,Desvío en no atendida,3,Desvío en ocupado,5,No molestar"
@@ -632,7 +632,7 @@ Friend Class clsInterno
             p(6) = "Recibe DISA,L," & Str(clsPROG_DESVIOS) & ",1,11,11,0,Recibe DISA,1,No recibe DISA"
             p(7) = "Grupo de internos,L," & Str(clsPROG_ESPECIAL2) & ",3,12,15,0,Sin grupo,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
             p(8) = "Tiempo de flash,L," & Str(clsPROG_ESPECIAL1) & ",3,0,0,0,100 mseg,1,600 mseg"
-            If pabx_n = 4 Then
+            If pabx_n = ID.AVIU_208 Then
                 p(9) = "Portero,L," & Str(clsPROG_ESPECIAL1) & ",3,1,1,0,No accede,1,Accede"
             Else
                 p(9) = "Porteros y busca personas,L," & Str(clsPROG_ESPECIAL1) & ",3,1,1,0,No accede,1,Accede"
@@ -654,11 +654,11 @@ Friend Class clsInterno
             p(24) = "Tabla de permitidos 2,L," & Str(clsPROG_ESPECIAL2) & ",3,5,6,0,Se aplica siempre,1,Se aplica en diurno,2,Se aplica en nocturno,3,No se aplica"
             p(25) = "Tabla de prohibidos 1,L," & Str(clsPROG_ESPECIAL2) & ",3,7,8,0,Se aplica siempre,1,Se aplica en diurno,2,Se aplica en nocturno,3,No se aplica"
             p(26) = "Tabla de prohibidos 2,L," & Str(clsPROG_ESPECIAL2) & ",3,9,10,0,Se aplica siempre,1,Se aplica en diurno,2,Se aplica en nocturno,3,No se aplica"
-            If pabx_n = 3 Or pabx_n = 4 Or pabx_n = 10 Then
+            If pabx_n = ID.AVIU_412 Or pabx_n = ID.AVIU_208 Or pabx_n = ID.AVIU_PPT Then
                 p(27) = "Categoría de RALL,L," & Str(clsPROG_ESPECIAL2) & ",3,0,2,0,Solo toma líneas del grupo preferido,1,Toma líneas de grupo preferido o del secundario,2,Toma líneas siempre que haya una libre"
                 p(28) = "Candado,D," & Str(clsCAND_INT) & ",1,4"
                 p(29) = "Identificación en display,L," & Str(clsPROG_ESPECIAL3) & ",3,4,4,0,No habilitada,1,Habilitada"
-                If pabx_n = 3 Or pabx_n = 10 Then
+                If pabx_n = ID.AVIU_412 Or pabx_n = ID.AVIU_PPT Then
                     If Miclave_num > clsPRIMER_INTELIGENTE And Miclave_num <= clsPRIMER_INTELIGENTE + 2 Then
                         p(30) = "Tipo,L," & Str(clsDATOS_LG - clsPRIMER_INTELIGENTE) & ",1,0,2,0,Común,1,Callavia NP36-E,7,Teléfono Inteligente Genérico"
                     End If
@@ -667,7 +667,7 @@ Friend Class clsInterno
                 p(27) = "Línea para POSNET,L," & Str(clsPROG_ESPECIAL3) & ",3,1,3,0,1,1,2,2,3,3,4,7,No asignada"
                 p(28) = "Categoría de RALL,L," & Str(clsPROG_ESPECIAL2) & ",3,0,2,0,Solo toma líneas del grupo preferido,1,Toma líneas de grupo preferido o del secundario,2,Toma líneas siempre que haya una libre"
                 p(29) = "Candado,D," & Str(clsCAND_INT) & ",1,4"
-                If pabx_n = 2 Or pabx_n = 7 Then
+                If pabx_n = ID.SELENIA_824 Or pabx_n = ID.SLX_824 Then
                     ' Must agree with the ranges above: only numbers from 13 have the slot 30 this
                     ' entry needs.
                     If Miclave_num > 12 Then
@@ -676,7 +676,7 @@ Friend Class clsInterno
                 Else
                     p(30) = "Identificación en display,L," & Str(clsPROG_ESPECIAL3) & ",3,4,4,0,No habilitada,1,Habilitada"
                 End If
-                If pabx_n = 3 Or pabx_n = 10 Then
+                If pabx_n = ID.AVIU_412 Or pabx_n = ID.AVIU_PPT Then
                     If Miclave_num > clsPRIMER_INTELIGENTE And Miclave_num <= clsPRIMER_INTELIGENTE + 2 Then
                         p(31) = "Tipo,L," & Str(clsDATOS_LG - clsPRIMER_INTELIGENTE) & ",1,0,2,0,Común,1,Callavia NP36-E,7,Teléfono Inteligente Genérico"
                     End If
@@ -687,11 +687,11 @@ Friend Class clsInterno
             End If
         End If
 
-        If pabx_n = 11 _
-        Or pabx_n = 5 _
-        Or pabx_n = 8 _
-        Or pabx_n = 7 _
-        Or pabx_n = 9 Then
+        If pabx_n = ID.CIO_160 _
+        Or pabx_n = ID.TKX_ID _
+        Or pabx_n = ID.CIO_64 _
+        Or pabx_n = ID.SLX_824 _
+        Or pabx_n = ID.CIO_PPT Then
             ' There are four ring groups per period. Day entries are e(1)–e(4) and night entries
             ' e(5)–e(8), with cant_num_desvio = 5 as the first night slot. Porters follow: day in
             ' e(9) and e(10), night in e(11) and e(12). s uses the same split: day s(1)–s(4),
@@ -750,10 +750,10 @@ Friend Class clsInterno
                 e(i + offset_portero_por_renglon) = "Suenan en nocturno portero" & Str(i + 1) & ",L,1,4," & _
                                                      Str(1 - i) & "," & Str(1 - i) & ",0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
             Next i
-            If pabx_n = 11 _
-            Or pabx_n = 5 _
-            Or pabx_n = 8 _
-            Or pabx_n = 9 Then
+            If pabx_n = ID.CIO_160 _
+            Or pabx_n = ID.TKX_ID _
+            Or pabx_n = ID.CIO_64 _
+            Or pabx_n = ID.CIO_PPT Then
                 'G R U P O   P O R    T O M A    L I N E A S
                 For i = 0 To num_entradas_dir
                     ' Chr(64 + 1) is "A", so the groups are named A to D. Group A takes range
@@ -767,7 +767,7 @@ Friend Class clsInterno
                     Str(12 - i * 4) & "," & Str(15 - i * 4) & ",0,No asignado,1,1,2,2,3,3,4,4,5,5,6,6,7,7,8,8,9,9"
                 Next
             End If
-            If pabx_n = 7 Then
+            If pabx_n = ID.SLX_824 Then
                 'G R U P O   P O R    T O M A    L I N E A S
                 For i = 0 To num_entradas_dir
                     s(i + 1) = "Sale en diurno por grupo de toma " & Chr(64 + i + 1) & ",L,0,4," & _
@@ -783,7 +783,7 @@ Friend Class clsInterno
             ' porters from e(2N+1). Each period has two porters except on model 4, which has one,
             ' so e ends at 2N+4 (2N+2 on model 4) and must stay within its 36 slots.
             cant_num_desvio = clsNUM_LU - 1
-            If pabx_n = 4 Then
+            If pabx_n = ID.AVIU_208 Then
                 offset_LG_x_renglones = cant_num_desvio + 2
                 offset_portero_por_renglon = (cant_num_desvio + 1) * 2 + 1
                 offset_portero_por_grupos = offset_portero_por_renglon + 1
@@ -813,7 +813,7 @@ Friend Class clsInterno
 
             'R E N G L O N    U N I C O
             For i = 0 To offset_LG_por_grupos
-                If pabx_n = 4 Then
+                If pabx_n = ID.AVIU_208 Then
                     e(i + offset_portero_por_renglon) = "Suenan en diurno portero,L,0,4," & _
                                                Str(1 - i) & "," & Str(1 - i) & ",0,No,1,Si"
                 Else
@@ -823,7 +823,7 @@ Friend Class clsInterno
                 End If
             Next i
             For i = 0 To offset_LG_por_grupos
-                If pabx_n = 4 Then
+                If pabx_n = ID.AVIU_208 Then
                     e(i + offset_portero_por_grupos) = "Suenan en nocturno portero,L,1,4," & _
                                                  Str(1 - i) & "," & Str(1 - i) & ",0,No,1,Si"
                 Else

@@ -67,18 +67,18 @@ Friend Class clsLualu
 	Private Sub Class_Initialize_Renamed()
 		' dimensionamos el array de descriptores de propiedad de la llamada
 		' El tamaño del array depende de la central donde estemos conectados
-		If clsPBX.pbxID = 3 Or clsPBX.pbxID = 4 Or clsPBX.pbxID = 7 Or clsPBX.isCIO Then
+		If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_208 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Or clsPBX.isCIO Then
 			' ReDim without Preserve clears the array, so the size is settled before any entry is
 			' written. The isCIO test comes last and wins, so a CIO exchange gets 15 entries even
 			' when pbxID is 7.
 			ReDim p(10)
-			If clsPBX.pbxID = 7 Then ReDim p(14)
+			If clsPBX.pbxID = clsPBX.ID.SLX_824 Then ReDim p(14)
 			If clsPBX.isCIO Then ReDim p(15)
 		Else
 			' Other exchanges keep only the unused slot 0, so the grid shows just the header row.
 			ReDim p(0)
 		End If
-		If clsPBX.pbxID = 3 Or clsPBX.pbxID = 4 Or clsPBX.pbxID = 7 Or clsPBX.isCIO Then
+		If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_208 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Or clsPBX.isCIO Then
 			' These six settings share one address and differ only in the fields after it.
 			p(1) = "Permiso de conexión LU-a-LU,L," & Str(clsPBX.clsDATOS_CENTRAL_4) & ",0,4,5,0,No permitido,1,Permitido"
 			p(2) = "Tiempo máximo de conexión,L," & Str(clsPBX.clsDATOS_CENTRAL_4) & ",0,6,7,0,2 minutos,1,5 minutos,2,15 minutos,3,30 minutos"
@@ -91,7 +91,7 @@ Friend Class clsLualu
 			p(9) = "Acceso a líneas del grupo 3,L," & Str(clsPBX.clsACCESO_LU_A_LU) & ",1,2,2,0,No permitido,1,Habilitado"
 			p(10) = "Acceso a líneas del grupo 4,L," & Str(clsPBX.clsACCESO_LU_A_LU) & ",1,3,3,0,No permitido,1,Habilitado"
 			' Groups 5 to 8 are written only where the ReDim above made room for them.
-			If clsPBX.pbxID = 7 Or clsPBX.isCIO Then
+			If clsPBX.pbxID = clsPBX.ID.SLX_824 Or clsPBX.isCIO Then
 				p(11) = "Acceso a líneas del grupo 5,L," & Str(clsPBX.clsACCESO_LU_A_LU) & ",1,4,4,0,No permitido,1,Habilitado"
 				p(12) = "Acceso a líneas del grupo 6,L," & Str(clsPBX.clsACCESO_LU_A_LU) & ",1,5,5,0,No permitido,1,Habilitado"
 				p(13) = "Acceso a líneas del grupo 7,L," & Str(clsPBX.clsACCESO_LU_A_LU) & ",1,6,6,0,No permitido,1,Habilitado"

@@ -61,7 +61,7 @@ Friend Class clsPulsadores
 
         ' Same position,value pair layout as getInternosList: four door panels when pbxID is 9,
         ' two otherwise.
-        If clsPBX.pbxID = 9 Then
+        If clsPBX.pbxID = clsPBX.ID.CIO_PPT Then
             getFPorterosList = ",0,1,1,2,2,3,3,4"
 
         Else
@@ -236,7 +236,7 @@ Friend Class clsPulsadores
     ''' </summary>
     Public Function getPulsOffsetFromKey(ByVal key As Short) As Short
 
-        If clsPBX.getPbxID() = 9 Then
+        If clsPBX.getPbxID() = clsPBX.ID.CIO_PPT Then
             Select Case key
                 Case 1
                     getPulsOffsetFromKey = 0
@@ -259,7 +259,7 @@ Friend Class clsPulsadores
                     getPulsOffsetFromKey = 0
             End Select
         End If
-        If clsPBX.getPbxID() = 10 Then
+        If clsPBX.getPbxID() = clsPBX.ID.AVIU_PPT Then
             Select Case key
                 Case 1
                     getPulsOffsetFromKey = 0

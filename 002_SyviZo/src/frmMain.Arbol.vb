@@ -18,11 +18,11 @@ Partial Friend Class frmMain
 		' must be empty before this call.
 		MiNodo = tvTreeView.Nodes.Add("cent",Central.Nombre)
         MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("ints", "Líneas internas")
-        If clsPBX.isCIO Or clsPBX.getPbxID() = 7 Then
+        If clsPBX.isCIO Or clsPBX.getPbxID() = clsPBX.ID.SLX_824 Then
             MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("gats", "Grupos de atención (internos)")
         End If
-        If clsPBX.isCIO Or clsPBX.pbxID = 7 Then
-            If clsPBX.pbxID = 9 Then
+        If clsPBX.isCIO Or clsPBX.pbxID = clsPBX.ID.SLX_824 Then
+            If clsPBX.pbxID = clsPBX.ID.CIO_PPT Then
                 MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("lurs", "Líneas urbanas")
                 MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("ggfp", "Frentes de porteros inteligentes")
                 MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("gpls", "Pulsadores")
@@ -30,7 +30,7 @@ Partial Friend Class frmMain
                 MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("lurs", "Líneas urbanas y porteros")
                 MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("ggfp", "Frentes de porteros inteligentes")
             End If
-        ElseIf clsPBX.pbxID = 10 Then
+        ElseIf clsPBX.pbxID = clsPBX.ID.AVIU_PPT Then
             MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("lurs", "Líneas urbanas")
             MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("ggfp", "Frentes de porteros inteligentes")
             MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("gpls", "Pulsadores")
@@ -48,7 +48,7 @@ Partial Friend Class frmMain
             If clsPBX.clsNUM_ANUN > 0 Then
                 MiNodo = tvTreeView.Nodes.Find("cent",True)(0).Nodes.Add("diss","Preatendedores y anunciador ")
             Else
-                If clsPBX.pbxID = 3 Or clsPBX.pbxID = 10 Or clsPBX.pbxID = 4 Then
+                If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_PPT Or clsPBX.pbxID = clsPBX.ID.AVIU_208 Then
                     If clsPBX.clsNUM_PA > 0 Then
                         MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("diss", "Preatendedor ")
                     End If
@@ -59,14 +59,14 @@ Partial Friend Class frmMain
                 End If
             End If
         End If
-		If clsPBX.pbxID <> 3 And clsPBX.pbxID <> 4 And clsPBX.pbxID <> 11 And clsPBX.pbxID <> 5 And clsPBX.pbxID <> 8 And clsPBX.pbxID <> 7 And clsPBX.pbxID <> 9 And clsPBX.pbxID <> 10 Then
+		If clsPBX.pbxID <> clsPBX.ID.AVIU_412 And clsPBX.pbxID <> clsPBX.ID.AVIU_208 And clsPBX.pbxID <> clsPBX.ID.CIO_160 And clsPBX.pbxID <> clsPBX.ID.TKX_ID And clsPBX.pbxID <> clsPBX.ID.CIO_64 And clsPBX.pbxID <> clsPBX.ID.SLX_824 And clsPBX.pbxID <> clsPBX.ID.CIO_PPT And clsPBX.pbxID <> clsPBX.ID.AVIU_PPT Then
             MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("ples", "Módulo de 8 I/O")
         End If
-		If clsPBX.pbxID = 3 or clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Then
+		If clsPBX.pbxID = clsPBX.ID.AVIU_412 or clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Then
             MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("lual", "Modo LU-a-LU")
         End If
 		'ojo si tiene internos ip
-		If clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Or clsPBX.pbxID = 9 Or clsPBX.pbxID = 10 Then
+		If clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Or clsPBX.pbxID = clsPBX.ID.CIO_PPT Or clsPBX.pbxID = clsPBX.ID.AVIU_PPT Then
             MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("ivis", "Internos virtuales")
             If clsPBX.ipAllowed(clsPBX.pbxID) Then
                 MiNodo = tvTreeView.Nodes.Find("cent", True)(0).Nodes.Add("ians", "Internos Android")
@@ -110,7 +110,7 @@ Partial Friend Class frmMain
             ' models Grupos_de_at must be empty.
             MiNodo = tvTreeView.Nodes.Find("gats", True)(0).Nodes.Add(GAt.Miclave, GAt.Nombre)
         Next GAt
-		If clsPBX.pbxID = 10 Or clsPBX.pbxID = 9  Or clsPBX.pbxID = 7 Or clsPBX.isCIO Then
+		If clsPBX.pbxID = clsPBX.ID.AVIU_PPT Or clsPBX.pbxID = clsPBX.ID.CIO_PPT  Or clsPBX.pbxID = clsPBX.ID.SLX_824 Or clsPBX.isCIO Then
             For Each GAt In Central.Grupos_de_fpi
                 ' Model 9 is listed here even when it is not CIO, but "ggfp" is added only under
                 ' CIO, model 7 or model 10. A model 9 without CIO must then have no Grupos_de_fpi.
@@ -179,7 +179,7 @@ Partial Friend Class frmMain
 		
 		' This model list must stay identical to the one that adds "ples", or Find finds no
 		' parent.
-		If clsPBX.pbxID <> 3 And clsPBX.pbxID <> 4 And clsPBX.pbxID <> 11 And clsPBX.pbxID <> 5 And clsPBX.pbxID <> 8 And clsPBX.pbxID <> 7 And clsPBX.pbxID <> 9 And clsPBX.pbxID <> 10 Then
+		If clsPBX.pbxID <> clsPBX.ID.AVIU_412 And clsPBX.pbxID <> clsPBX.ID.AVIU_208 And clsPBX.pbxID <> clsPBX.ID.CIO_160 And clsPBX.pbxID <> clsPBX.ID.TKX_ID And clsPBX.pbxID <> clsPBX.ID.CIO_64 And clsPBX.pbxID <> clsPBX.ID.SLX_824 And clsPBX.pbxID <> clsPBX.ID.CIO_PPT And clsPBX.pbxID <> clsPBX.ID.AVIU_PPT Then
             MiNodo = tvTreeView.Nodes.Find("ples", True)(0).Nodes.Add("remo", "Modos de relés")
             MiNodo = tvTreeView.Nodes.Find("ples", True)(0).Nodes.Add("refe", "Relés por fecha")
             MiNodo = tvTreeView.Nodes.Find("ples", True)(0).Nodes.Add("redi", "Relés por día")
@@ -187,7 +187,7 @@ Partial Friend Class frmMain
             MiNodo = tvTreeView.Nodes.Find("ples", True)(0).Nodes.Add("enin", "Entrada a interno")
         End If
 		' This must match the model list that adds "lual".
-		If clsPBX.pbxID = 3 Or clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Then
+		If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Then
 			Dim vLualu As clsLualu
 			For Each vLualu In Central.Lualus
                 MiNodo = tvTreeView.Nodes.Find("lual", True)(0).Nodes.Add(vLualu.Miclave, vLualu.Nombre)

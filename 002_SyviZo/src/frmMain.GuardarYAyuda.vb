@@ -81,7 +81,7 @@ Partial Friend Class frmMain
 
                 pbxProgID = clsPBX.getProgrammerName
 
-                If clsPBX.pbxID = 3 Or clsPBX.pbxID = 10 Or clsPBX.pbxID = 4 Then
+                If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_PPT Or clsPBX.pbxID = clsPBX.ID.AVIU_208 Then
                 ElseIf ModoPreatencion Then
                     ' Only when pre-attention is on, and never for models 3, 10 and 4, the spaces
                     ' in the name become "!".
@@ -108,7 +108,7 @@ Partial Friend Class frmMain
 
                 clsPBX.stoProgrammerVersion = versionstring
 
-                If clsPBX.pbxID = 3 Or clsPBX.pbxID = 10 Or clsPBX.pbxID = 4 Or clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Or clsPBX.pbxID = 9 Then
+                If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_PPT Or clsPBX.pbxID = clsPBX.ID.AVIU_208 Or clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Or clsPBX.pbxID = clsPBX.ID.CIO_PPT Then
 
                     resfilebin = pbxProgID
                     ' Header models get a fixed 64-character block padded with Chr(255) instead of
@@ -138,7 +138,7 @@ Partial Friend Class frmMain
                     If i Mod 1024 = 0 Then System.Windows.Forms.Application.DoEvents()
                 Next
 
-                If clsPBX.pbxID = 3 Or clsPBX.pbxID = 3 Or clsPBX.pbxID = 4 Then
+                If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_208 Then
 
                     newText = "V E R S I O N _ 0 1 . 0 "
                     newText = Replace(newText, " ", Chr(0))
@@ -166,7 +166,7 @@ Partial Friend Class frmMain
                     End If
                 End If
 
-                If clsPBX.pbxID = 3 Or clsPBX.pbxID = 10 Or clsPBX.pbxID = 4 Then
+                If clsPBX.pbxID = clsPBX.ID.AVIU_412 Or clsPBX.pbxID = clsPBX.ID.AVIU_PPT Or clsPBX.pbxID = clsPBX.ID.AVIU_208 Then
                     If saveAsMap Then
                         saveAsMap = False
                         ' A map drops the last 192 characters. Data shorter than that throws. The
@@ -176,7 +176,7 @@ Partial Friend Class frmMain
                     Else
                         archivo.Write(realDataString)
                     End If
-                ElseIf clsPBX.pbxID = 9 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Then
+                ElseIf clsPBX.pbxID = clsPBX.ID.CIO_PPT Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Then
                     If saveAsMap Then
                         saveAsMap = False
                         archivo.Write(VB.Mid(realDataString, 1, realDataString.Length - 192))

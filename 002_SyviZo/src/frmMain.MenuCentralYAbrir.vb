@@ -332,7 +332,7 @@ Partial Friend Class frmMain
             Select Case clsPBX.pbxID
 
 
-                Case 3, 4
+                Case clsPBX.ID.AVIU_412, clsPBX.ID.AVIU_208
 
             End Select
 
@@ -348,7 +348,7 @@ Partial Friend Class frmMain
             End If
 
             ' Models 3, 4 and 10 are always put in mode 2, whatever the flag says.
-            If (clsPBX.pbxID = 3) Or (clsPBX.pbxID = 10) Or (clsPBX.pbxID = 4) Then
+            If (clsPBX.pbxID = clsPBX.ID.AVIU_412) Or (clsPBX.pbxID = clsPBX.ID.AVIU_PPT) Or (clsPBX.pbxID = clsPBX.ID.AVIU_208) Then
                 ModoPreatencion = True
                 clsPBX.clsPreatMode = &H2S
             End If
@@ -428,8 +428,8 @@ Partial Friend Class frmMain
             ' continues.
             If ((clsPBX.pbxSMSerialNumber.Length = 0) _
                 Or clsPBX.pbxSMSerialNumber.Equals("00000")) _
-                AndAlso ((clsPBX.pbxID = 11) Or (clsPBX.pbxID = 5) Or (clsPBX.pbxID = 8) _
-                    Or (clsPBX.pbxID = 7) Or (clsPBX.pbxID = 9)) Then
+                AndAlso ((clsPBX.pbxID = clsPBX.ID.CIO_160) Or (clsPBX.pbxID = clsPBX.ID.TKX_ID) Or (clsPBX.pbxID = clsPBX.ID.CIO_64) _
+                    Or (clsPBX.pbxID = clsPBX.ID.SLX_824) Or (clsPBX.pbxID = clsPBX.ID.CIO_PPT)) Then
                 MessageBox.Show("Este archivo no contiene el número de serie" & vbNewLine _
                             & "de la central seleccionada: " & clsPBX.clsCentralName & vbNewLine _
                             & vbNewLine & "Puede contener programación de fábrica," & vbNewLine _
@@ -441,8 +441,8 @@ Partial Friend Class frmMain
 
             fuente = "_stoProgName:|" & encontrado & "|" & versionofprogramer & "|"
 
-            If ((clsPBX.pbxID = 11) Or (clsPBX.pbxID = 5) Or (clsPBX.pbxID = 8) _
-                Or (clsPBX.pbxID = 7) Or (clsPBX.pbxID = 9)) And Not commDialog Then
+            If ((clsPBX.pbxID = clsPBX.ID.CIO_160) Or (clsPBX.pbxID = clsPBX.ID.TKX_ID) Or (clsPBX.pbxID = clsPBX.ID.CIO_64) _
+                Or (clsPBX.pbxID = clsPBX.ID.SLX_824) Or (clsPBX.pbxID = clsPBX.ID.CIO_PPT)) And Not commDialog Then
                 ' For models 5, 7, 8, 9 and 11 loaded from the default file, the stored pre-answer
                 ' word overrides the "!" flag. clsMODO_PREATENCION is scaled by two and moved past
                 ' the &H40-byte header that is stripped below. The second byte is read first. FFFF
@@ -478,14 +478,14 @@ Partial Friend Class frmMain
                         "Programador Callavia", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
 
-                If (clsPBX.pbxID = 3) _
-                    Or (clsPBX.pbxID = 10) _
-                    Or (clsPBX.pbxID = 4) _
-                    Or (clsPBX.pbxID = 11) _
-                    Or (clsPBX.pbxID = 5) _
-                    Or (clsPBX.pbxID = 8) _
-                    Or (clsPBX.pbxID = 7) _
-                    Or (clsPBX.pbxID = 9) Then
+                If (clsPBX.pbxID = clsPBX.ID.AVIU_412) _
+                    Or (clsPBX.pbxID = clsPBX.ID.AVIU_PPT) _
+                    Or (clsPBX.pbxID = clsPBX.ID.AVIU_208) _
+                    Or (clsPBX.pbxID = clsPBX.ID.CIO_160) _
+                    Or (clsPBX.pbxID = clsPBX.ID.TKX_ID) _
+                    Or (clsPBX.pbxID = clsPBX.ID.CIO_64) _
+                    Or (clsPBX.pbxID = clsPBX.ID.SLX_824) _
+                    Or (clsPBX.pbxID = clsPBX.ID.CIO_PPT) Then
                     ' The header is &H40 bytes for the listed models. For the others it is the
                     ' programmer name plus 6 bytes. A 1000-character file for model 5 keeps its
                     ' last 936 characters.
@@ -500,14 +500,14 @@ Partial Friend Class frmMain
                 For k = inicio To Len(txt) - 1
                     mem(k) = Asc(Mid(txt, k + 1, 1))
 
-                    If Not (clsPBX.pbxID = 11) _
-                        And Not (clsPBX.pbxID = 5) _
-                        And Not (clsPBX.pbxID = 8) _
-                        And Not (clsPBX.pbxID = 7) _
-                        And Not (clsPBX.pbxID = 3) _
-                        And Not (clsPBX.pbxID = 10) _
-                        And Not (clsPBX.pbxID = 4) _
-                        And Not (clsPBX.pbxID = 9) Then
+                    If Not (clsPBX.pbxID = clsPBX.ID.CIO_160) _
+                        And Not (clsPBX.pbxID = clsPBX.ID.TKX_ID) _
+                        And Not (clsPBX.pbxID = clsPBX.ID.CIO_64) _
+                        And Not (clsPBX.pbxID = clsPBX.ID.SLX_824) _
+                        And Not (clsPBX.pbxID = clsPBX.ID.AVIU_412) _
+                        And Not (clsPBX.pbxID = clsPBX.ID.AVIU_PPT) _
+                        And Not (clsPBX.pbxID = clsPBX.ID.AVIU_208) _
+                        And Not (clsPBX.pbxID = clsPBX.ID.CIO_PPT) Then
                         ' On the other models, a pre-answer byte of 6 or less keeps the chosen
                         ' mode. A larger value switches to the voice-mail ports and calls
                         ' changePreat(0).
@@ -537,14 +537,14 @@ Partial Friend Class frmMain
                 Err.Raise(513)
             End If
 
-            If (clsPBX.pbxID = 3) _
-                Or (clsPBX.pbxID = 10) _
-                Or (clsPBX.pbxID = 4) _
-                Or (clsPBX.pbxID = 11) _
-                Or (clsPBX.pbxID = 5) _
-                Or (clsPBX.pbxID = 8) _
-                Or (clsPBX.pbxID = 7) _
-                Or (clsPBX.pbxID = 9) Then
+            If (clsPBX.pbxID = clsPBX.ID.AVIU_412) _
+                Or (clsPBX.pbxID = clsPBX.ID.AVIU_PPT) _
+                Or (clsPBX.pbxID = clsPBX.ID.AVIU_208) _
+                Or (clsPBX.pbxID = clsPBX.ID.CIO_160) _
+                Or (clsPBX.pbxID = clsPBX.ID.TKX_ID) _
+                Or (clsPBX.pbxID = clsPBX.ID.CIO_64) _
+                Or (clsPBX.pbxID = clsPBX.ID.SLX_824) _
+                Or (clsPBX.pbxID = clsPBX.ID.CIO_PPT) Then
                 ' The listed models never use voice-mail ports for pre-answer.
                 gEnableVMPorts = False
                 PreatByVoiceMail = False

@@ -51,13 +51,13 @@ Partial Friend Class frmMain
             Label2.Text &= vbCrLf & vbCrLf & "Seleccione un interno, para obtener el menú."
             Label2.ForeColor = Color.Red
         ElseIf (treeName.Equals("diss") Or treeName.Equals("anun")) And e.Button() = Windows.Forms.MouseButtons.Right Then
-            If (clsPBX.pbxID = 4) Then
+            If (clsPBX.pbxID = clsPBX.ID.AVIU_208) Then
                 ' The point is relative to the control passed in, which is the tree for mouse
                 ' events coming from tvTreeView_MouseUp.
                 ContextMenuStrip2.Show(CType(Control, Control), New Point(e.X, e.Y))
             End If
         ElseIf treeName.Equals("disa") And e.Button() = Windows.Forms.MouseButtons.Right Then
-            If (clsPBX.pbxID = 4) Then
+            If (clsPBX.pbxID = clsPBX.ID.AVIU_208) Then
                 ContextMenuStrip2.Show(CType(Control, Control), New Point(e.X, e.Y))
             End If
         Else
@@ -73,7 +73,7 @@ Partial Friend Class frmMain
             If treeName.Equals("msje") And e.Button = Windows.Forms.MouseButtons.Right Then
                 id_pre = getParentTag(Clave_nodo_visible)
                 nombre_msj = Central.DISAs.Item(id_pre).colMsjs.Item(Clave_nodo_visible).Nombre
-                If (clsPBX.pbxID = 4) Then
+                If (clsPBX.pbxID = clsPBX.ID.AVIU_208) Then
                     ContextMenuStrip2.Show(CType(Control, Control), New Point(e.X, e.Y))
                 End If
             End If
@@ -381,7 +381,7 @@ Partial Friend Class frmMain
     Private Sub InformaciónSobreGruposToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InformaciónSobreGruposToolStripMenuItem.Click
         ' Group information is offered only for exchange types 5, 7, 8, 9 and 11. All other types
         ' get the warning.
-        If clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Or clsPBX.pbxID = 9 Then
+        If clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Or clsPBX.pbxID = clsPBX.ID.CIO_PPT Then
             frmInfo.TextBox1.Text = getGroupInfo(True)
             frmInfo.ShowDialog()
         Else
@@ -413,25 +413,25 @@ Partial Friend Class frmMain
         ' Types 5 and 11 open the same page. Any type not listed, including an unset one, opens
         ' the general products page.
         Select Case clsPBX.pbxID
-            Case 1, 6
+            Case clsPBX.ID.TEKNA_1296, clsPBX.ID.TEKNA_1248
                 WebURL = "http://www.pbx-vendor.example/centrales/tekna.shtml"
-            Case 2
+            Case clsPBX.ID.SELENIA_824
                 WebURL = "http://www.pbx-vendor.example/centrales/selenia824.shtml"
-            Case 3
+            Case clsPBX.ID.AVIU_412
                 WebURL = "http://www.pbx-vendor.example/producto/aviu-4-12/"
-            Case 4
+            Case clsPBX.ID.AVIU_208
                 WebURL = "http://www.pbx-vendor.example/producto/aviu-2-8/"
-            Case 5
+            Case clsPBX.ID.TKX_ID
                 WebURL = "http://www.pbx-vendor.example/producto/cio-144/"
-            Case 8
+            Case clsPBX.ID.CIO_64
                 WebURL = "http://www.pbx-vendor.example/producto/cio-64/"
-            Case 7
+            Case clsPBX.ID.SLX_824
                 WebURL = "http://www.pbx-vendor.example/productos/slx-24/"
-            Case 9
+            Case clsPBX.ID.CIO_PPT
                 WebURL = "http://www.pbx-vendor.example/producto/passport-144/"
-            Case 10
+            Case clsPBX.ID.AVIU_PPT
                 WebURL = "http://www.pbx-vendor.example/producto/passport-12/"
-            Case 11
+            Case clsPBX.ID.CIO_160
                 WebURL = "http://www.pbx-vendor.example/producto/cio-144/"
             Case Else
                 ' Enlazo a la pag. principal de productos.
@@ -458,9 +458,9 @@ Partial Friend Class frmMain
         Select Case clsPBX.pbxID
             ' Types 5, 7, 8 and 11 pass the argument 1 to the tool. Types 1, 2 and 6 start it
             ' without arguments. Any other type exits before the progress display is touched.
-            Case 5, 7, 8, 11
+            Case clsPBX.ID.TKX_ID, clsPBX.ID.SLX_824, clsPBX.ID.CIO_64, clsPBX.ID.CIO_160
                 cad_cmd = "javaw -jar BelmeRix.jar 1"
-            Case 1, 2, 6
+            Case clsPBX.ID.TEKNA_1296, clsPBX.ID.SELENIA_824, clsPBX.ID.TEKNA_1248
                 cad_cmd = "javaw -jar BelmeRix.jar"
             Case Else
                 MessageBox.Show("Opción no disponible" & vbCrLf & "para la central seleccionada." & vbCrLf, "Administrador de programación remota", MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -249,7 +249,7 @@ Partial Friend Class frmMain
                     If tagtype = "ians" Then _lblTitle_0.Text = "Internos Android"
                     If tagtype = "voip" Then _lblTitle_0.Text = "VoIP"
                     ' For pbxID 11, 5, 8 and 7 the line category title also mentions door phones.
-                    If clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Then
+                    If clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Then
                         If tagtype = "lurs" Then _lblTitle_0.Text = "Líneas urbanas y porteros"
                     Else
                         If tagtype = "lurs" Then _lblTitle_0.Text = "Líneas urbanas"

@@ -145,11 +145,11 @@ Partial Friend Class frmMain
     Public Function insertSeparator(ByVal i As Integer, ByVal colbyrow As Integer) As Boolean
         insertSeparator = False
         Select Case clsPBX.pbxID
-            Case 5
+            Case clsPBX.ID.TKX_ID
                 If i = 144 Then insertSeparator = True
-            Case 8
+            Case clsPBX.ID.CIO_64
                 If i = 64 Then insertSeparator = True
-            Case 7
+            Case clsPBX.ID.SLX_824
                 If i = 24 Then insertSeparator = True
             Case Else
                 insertSeparator = False
@@ -175,13 +175,13 @@ Partial Friend Class frmMain
                    "en formato: base [flexible]." & vbNewLine & vbNewLine
         Dim col_per_row As Integer = 4
         ' Columns per line are 6 for models 5 and 9, 5 for model 11, and 4 otherwise.
-        If clsPBX.pbxID = 5 Or clsPBX.pbxID = 9 Then
+        If clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_PPT Then
             col_per_row = 6
         End If
-        If clsPBX.pbxID = 11 Then
+        If clsPBX.pbxID = clsPBX.ID.CIO_160 Then
             col_per_row = 5
         End If
-        If clsPBX.pbxID = 8 Then
+        If clsPBX.pbxID = clsPBX.ID.CIO_64 Then
             col_per_row = 4
         End If
         For Each interno In Central.Internos
@@ -251,7 +251,7 @@ Partial Friend Class frmMain
         str = "Esta tabla presenta la información, para " & clsPBX.getFullName(clsPBX.pbxID) & "," & vbNewLine & _
                    "en formato: grupo de atención [base,...,base]." & vbNewLine & vbNewLine
         ' These models get one group per line.
-        If clsPBX.pbxID = 11 Or clsPBX.pbxID = 5 Or clsPBX.pbxID = 8 Or clsPBX.pbxID = 7 Or clsPBX.pbxID = 9 Then
+        If clsPBX.pbxID = clsPBX.ID.CIO_160 Or clsPBX.pbxID = clsPBX.ID.TKX_ID Or clsPBX.pbxID = clsPBX.ID.CIO_64 Or clsPBX.pbxID = clsPBX.ID.SLX_824 Or clsPBX.pbxID = clsPBX.ID.CIO_PPT Then
             col_per_row = 1
         End If
         For Each Grupo In Central.Grupos_de_at
