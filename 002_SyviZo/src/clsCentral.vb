@@ -785,11 +785,9 @@ Friend Class clsCentral
         mvarLua_tablas = Nothing
         mvarExternos = Nothing
         mvarGruposLus = Nothing
-        mvarTablas_de_perm_proh = Nothing
         mvarTablas_de_numeracion = Nothing
         mvarAgendaGeneral = Nothing
         mvarAgendasIndividuales = Nothing
-        mvarDISAs = Nothing
         mvarTabla_de_rall = Nothing
         mvarLualus = Nothing
         mvarVoIPs = Nothing

@@ -1161,7 +1161,7 @@ Public Class clsPBX
                 clsOFFSET_ANDROID = 4
                 clsNUM_LG = 48
                 clsNUM_PA = 4
-                clsNUM_ANUN = 00
+                clsNUM_ANUN = 0
 
 
                 ' Valores a escribir en el fichero de test

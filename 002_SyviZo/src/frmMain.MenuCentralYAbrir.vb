@@ -259,7 +259,6 @@ Partial Friend Class frmMain
         Dim versionofprogramer As String = ""
         Dim encontrado As String = ""
 
-        Dim commDialog As Boolean = dialog
 
         Dim counter As Integer
         Dim header As Integer
@@ -280,7 +279,7 @@ Partial Friend Class frmMain
 
             'Si se ha sido invocada la funcion  desdes menus entonces
             'usar commondialogbox para obtener el nombre del archivo
-            If commDialog Then
+            If dialog Then
 
                 With DlgAbrir
                     .Title = "Abrir"
@@ -442,7 +441,7 @@ Partial Friend Class frmMain
             fuente = "_stoProgName:|" & encontrado & "|" & versionofprogramer & "|"
 
             If ((clsPBX.pbxID = clsPBX.ID.CIO_160) Or (clsPBX.pbxID = clsPBX.ID.TKX_ID) Or (clsPBX.pbxID = clsPBX.ID.CIO_64) _
-                Or (clsPBX.pbxID = clsPBX.ID.SLX_824) Or (clsPBX.pbxID = clsPBX.ID.CIO_PPT)) And Not commDialog Then
+                Or (clsPBX.pbxID = clsPBX.ID.SLX_824) Or (clsPBX.pbxID = clsPBX.ID.CIO_PPT)) And Not dialog Then
                 ' For models 5, 7, 8, 9 and 11 loaded from the default file, the stored pre-answer
                 ' word overrides the "!" flag. clsMODO_PREATENCION is scaled by two and moved past
                 ' the &H40-byte header that is stripped below. The second byte is read first. FFFF
@@ -467,7 +466,7 @@ Partial Friend Class frmMain
             ' A programmer-name mismatch is accepted only when the default file is loaded without
             ' the dialog, and then only with a warning. From the dialog, a mismatch raises error
             ' 513, which lands in the Catch block below.
-            If (encontrado = versionofprogramer) Or (Not commDialog) Then
+            If (encontrado = versionofprogramer) Or (Not dialog) Then
                 If (encontrado <> versionofprogramer) Then
                     MessageBox.Show("El archivo corresponde a un equipo Callavia " & clsPBX.clsCentralName _
                         & vbNewLine & "que no fue generado por esta versión del programador." _

@@ -340,9 +340,9 @@ Partial Friend Class frmMain
             End If
             'validate only magic init numbers 170, 85, 42 to verify the file
             If DataBuffer(31) = 170 And DataBuffer(32) = 85 And DataBuffer(33) = 42 And _
-                (DataBuffer(34) = 160 Or DataBuffer(34) = 161) Then
-                ' The header is accepted only if bytes 31 to 33 match and byte 34 is 160
-                ' or 161. Only then is isHID changed; otherwise it keeps its previous value,
+                (DataBuffer(34) = MAX_INTERNOS Or DataBuffer(34) = 161) Then
+                ' The header is accepted only if bytes 31 to 33 match and byte 34 is MAX_INTERNOS
+                ' (160) or 161. Only then is isHID changed; otherwise it keeps its previous value,
                 ' which invokeUSBP later relies on.
                 openInfo = True
                 If DataBuffer(34) = 161 Then

@@ -238,7 +238,7 @@ Partial Friend Class frmMain
     ''' </summary>
     Function getGroupInfo(ByVal show As Boolean) As String
         Dim Grupo As clsGrupoAt
-        Dim str, str2, lastline As String
+        Dim str, str2, miembros As String
         Dim reportstr As String = ""
         str = ""
         str2 = ""
@@ -259,16 +259,16 @@ Partial Friend Class frmMain
             ' Every group is loaded into ListaPropiedades in turn, so the grid ends up showing the
             ' last group. The tree selection is set again after the loop.
             Grupo.MostrarPropiedades(ListaPropiedades)
-            lastline = ""
+            miembros = ""
             For miembro = 1 To 12
                 If (Grupo.calcular_propiedad(miembro).Equals("No asignada")) Then
                     numStr = "NA"
                 Else
                     numStr = Grupo.calcular_propiedad(miembro)
                 End If
-                lastline = lastline & numStr & ", "
+                miembros = miembros & numStr & ", "
             Next
-            str = str & nameGrp & " [" & lastline & "]"
+            str = str & nameGrp & " [" & miembros & "]"
             i = i + 1
             If (i Mod col_per_row = 0) Then
                 colbyrow = colbyrow + 1
